@@ -1,0 +1,7 @@
+public partial class ProtectedCleanup
+{
+    protected virtual void ReleaseManaged()
+    {
+        FirstCount++;
+    }
+}
