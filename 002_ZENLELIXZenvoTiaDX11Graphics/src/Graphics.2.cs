@@ -75,7 +75,8 @@ public partial class Graphics : ICloneable, IDisposable
         // misses. This line forces it to 0. For example, (0,0) to (-1,0) gives an angle of 0.
         if (x2 < x1 & y2 - y1 == 0) Ang1 = 0;
 
-        if (x2 < x1 & y2 - y1 > 0) Ang1 += Math.PI;
+        // Angles between -180 and -90 degrees (right to left, falling) are turned the same way.
+        if (x2 < x1 & y2 - y1 < 0) Ang1 += Math.PI;
         DXTempTextData[DXNumberTempTexts].color = clr;
         // Temp labels always use size 10. Legend labels use 13.
         DXTempTextData[DXNumberTempTexts].asize = 10f;
@@ -597,9 +598,8 @@ public partial class Graphics : ICloneable, IDisposable
         var pNum = Information.UBound(x1, 1);
         for (var i = 1; i <= pNum; i++)
         {
-            // Draws a point as a circle of diameter 2 * width, whose top-left corner is offset by
-            // half a width.
-            if(isPoint[i]) Grap.DrawEllipse(p1, x1[i] - width / 2, y1[i] - width / 2, 2 * width, 2 * width);
+            // Draws a point as a circle of diameter 2 * width centred on the point.
+            if(isPoint[i]) Grap.DrawEllipse(p1, x1[i] - width, y1[i] - width, 2 * width, 2 * width);
             else Grap.DrawLine(p1, x1[i], y1[i], x2[i], y2[i]);
         }
         Grap.Flush(global::System.Drawing.Drawing2D.FlushIntention.Sync);

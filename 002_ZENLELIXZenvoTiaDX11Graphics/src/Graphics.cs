@@ -51,17 +51,6 @@ namespace ZENLELIX.ZenvoTia.DX11.Graphics
             float num8 = 0.0f;
             float num9 = 0.0f;
             this.TransformRealToScreen((double)x3, (double)y3, (double)z3, ref num7, ref num8, ref num9);
-            // Early exit returns false so callers can tell the triangle was culled; lighting work
-            // below is skipped for it.
-            if ((double)x1 < 0.0 && (double)x2 < 0.0 && (double)x3 < 0.0)
-                return false;
-            if ((double)y1 < 0.0 && (double)y2 < 0.0 && (double)y3 < 0.0)
-                return false;
-            // A triangle is skipped only when all three vertices lie past the same edge of the
-            // clip bounds; a triangle straddling an edge is still drawn. The tests read the model
-            // coordinates x1..x3 and y1..y3, not the projected screen values.
-            if ((double)x1 > (double)grap.ClipBounds.Width && (double)x2 > (double)grap.ClipBounds.Width && (double)x3 > (double)grap.ClipBounds.Width || (double)y1 > (double)grap.ClipBounds.Height && (double)y2 > (double)grap.ClipBounds.Height && (double)y3 > (double)grap.ClipBounds.Height)
-                return false;
             // Screen coordinates are divided by scaleFactor to map the on-screen view onto the
             // printer surface, then offset by the centring origin.
             PointF[] pts = new PointF[3]
@@ -70,6 +59,17 @@ namespace ZENLELIX.ZenvoTia.DX11.Graphics
         new PointF(startX1 + num4 / scaleFactor, startY1 + num5 / scaleFactor),
         new PointF(startX1 + num7 / scaleFactor, startY1 + num8 / scaleFactor)
             };
+            // Early exit returns false so callers can tell the triangle was culled; lighting work
+            // below is skipped for it.
+            if ((double)pts[0].X < 0.0 && (double)pts[1].X < 0.0 && (double)pts[2].X < 0.0)
+                return false;
+            if ((double)pts[0].Y < 0.0 && (double)pts[1].Y < 0.0 && (double)pts[2].Y < 0.0)
+                return false;
+            // A triangle is skipped only when all three vertices lie past the same edge of the
+            // clip bounds; a triangle straddling an edge is still drawn. The tests read the
+            // vertices' page positions.
+            if ((double)pts[0].X > (double)grap.ClipBounds.Width && (double)pts[1].X > (double)grap.ClipBounds.Width && (double)pts[2].X > (double)grap.ClipBounds.Width || (double)pts[0].Y > (double)grap.ClipBounds.Height && (double)pts[1].Y > (double)grap.ClipBounds.Height && (double)pts[2].Y > (double)grap.ClipBounds.Height)
+                return false;
             Vector4 vector4_1 = new Vector4(Clr1.Red, Clr1.Green, Clr1.Blue, Clr1.Alpha);
             Vector4 vector4_2 = new Vector4(Clr2.Red, Clr2.Green, Clr2.Blue, Clr2.Alpha);
             Vector4 vector4_3 = new Vector4(Clr3.Red, Clr3.Green, Clr3.Blue, Clr3.Alpha);
@@ -230,7 +230,7 @@ namespace ZENLELIX.ZenvoTia.DX11.Graphics
                 {
                     int color = this.DXTextData[index].color;
                     int alpha = 255;
-                    Color color1 = this.ConvertIntegerToColor(color, ref alpha);
+                    Color color1 = ConvertIntegerToColor(color, ref alpha);
                     new SharpDX.Color(color1.R, color1.G, color1.B, byte.MaxValue);
                     string a1 = this.DXTextData[index].a1;
                     float num2 = this.DXTextData[index].asize;
@@ -302,7 +302,7 @@ namespace ZENLELIX.ZenvoTia.DX11.Graphics
                     double x;
                     int color = this.DXLoadTexts[index].clr;
                     int alpha = 255;
-                    Color sdColor = this.ConvertIntegerToColor(color, ref alpha);
+                    Color sdColor = ConvertIntegerToColor(color, ref alpha);
                     new SharpDX.Color(sdColor.R, sdColor.G, sdColor.B, byte.MaxValue);
                     str = this.DXLoadTexts[index].a1;
                     num2 = this.DXLoadTexts[index].asize;
