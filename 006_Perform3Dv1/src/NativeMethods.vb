@@ -1,6 +1,7 @@
 Imports System.Runtime.InteropServices
 Imports System.Runtime.InteropServices.ComTypes
 Imports System.Security
+Namespace Global.NativeMethodsCore
 Class NativeMethods
     Friend Const OLEAUT32 As String = "oleaut32.dll"
     Friend Const OLE32 As String = "ole32.dll"
@@ -13,6 +14,8 @@ Class NativeMethods
     ''' </summary>
     <SecurityCritical()>
     Public Shared Function GetActiveObject(progID As String) As Object
+        ' Off Windows there is no COM: the program registers its object in the AppDomain data instead.
+        If Environment.OSVersion.Platform <> PlatformID.Win32NT Then Return AppDomain.CurrentDomain.GetData(progID)
         Dim rslt As Object = Nothing
         Dim clsid As Guid
         Try
@@ -31,6 +34,8 @@ Class NativeMethods
     ''' </summary>
     <SecurityCritical()>
     Public Shared Function GetObjectFromROT(progID As String) As Object
+        ' Off Windows the running object is read from the AppDomain data under its item moniker's name.
+        If Environment.OSVersion.Platform <> PlatformID.Win32NT Then Return AppDomain.CurrentDomain.GetData("!" & progID)
         Dim result As Object = Nothing
         Dim rot As IRunningObjectTable = Nothing
         If GetRunningObjectTable(0, rot) = 0 Then
@@ -71,3 +76,4 @@ Class NativeMethods
     End Function
 
 End Class
+End Namespace

@@ -1,7 +1,6 @@
 ''' <summary>
 ''' Element wrapper. Unlike the sub-areas of the structure model, the per-type element data
-''' properties below are neither wrapped nor cached. Each read returns the inner object's value
-''' directly.
+''' properties below are not cached: each read wraps the inner object's value anew.
 ''' </summary>
 Friend Class wElements
     Inherits cWrapper(Of cElements)
@@ -70,78 +69,77 @@ Friend Class wElements
         End Set
     End Property
     ''' <summary>
-    ''' This wrapper keeps no copy of any element data object. Whether two reads return the same
-    ''' instance depends only on the inner object, so hold the result if one instance is needed
-    ''' across several calls.
+    ''' This wrapper keeps no copy of any element data object: two reads return two wrappers, so hold
+    ''' the result if one instance is needed across several calls.
     ''' </summary>
     Public ReadOnly Property SimpleBarElement As cElementDataSimpleBarX Implements cElements.SimpleBarElement
         Get
-            Return ObjInner.SimpleBarElement
+            Return New wElementDataSimpleBarX(ObjInner.SimpleBarElement, Me.OAPIVersionNumberGUI)
         End Get
     End Property
     Public ReadOnly Property FrameElement As cElementDataBeamColumnBraceOtherFrameX Implements cElements.FrameElement
         Get
-            Return ObjInner.FrameElement
+            Return New wElementDataBeamColumnBraceOtherFrameX(ObjInner.FrameElement, Me.OAPIVersionNumberGUI)
         End Get
     End Property
     Public ReadOnly Property PanelZoneElement As cElementDataPanelZoneX Implements cElements.PanelZoneElement
         Get
-            Return ObjInner.PanelZoneElement
+            Return New wElementDataPanelZoneX(ObjInner.PanelZoneElement, Me.OAPIVersionNumberGUI)
         End Get
     End Property
     Public ReadOnly Property ShearWallElement As cElementDataShearWallX Implements cElements.ShearWallElement
         Get
-            Return ObjInner.ShearWallElement
+            Return New wElementDataShearWallX(ObjInner.ShearWallElement, Me.OAPIVersionNumberGUI)
         End Get
     End Property
     Public ReadOnly Property GeneralWallElement As cElementDataGeneralWallX Implements cElements.GeneralWallElement
         Get
-            Return ObjInner.GeneralWallElement
+            Return New wElementDataGeneralWallX(ObjInner.GeneralWallElement, Me.OAPIVersionNumberGUI)
         End Get
     End Property
     Public ReadOnly Property SlabOrShellElement As cElementDataSlabOrShellWallX Implements cElements.SlabOrShellElement
         Get
-            Return ObjInner.SlabOrShellElement
+            Return New wElementDataSlabOrShellWallX(ObjInner.SlabOrShellElement, Me.OAPIVersionNumberGUI)
         End Get
     End Property
     Public ReadOnly Property InfillPanelElement As cElementDataInfillPanelX Implements cElements.InfillPanelElement
         Get
-            Return ObjInner.InfillPanelElement
+            Return New wElementDataInfillPanelX(ObjInner.InfillPanelElement, Me.OAPIVersionNumberGUI)
         End Get
     End Property
     Public ReadOnly Property SeismicIsolatorElement As cElementDataSeismicIsolatorX Implements cElements.SeismicIsolatorElement
         Get
-            Return ObjInner.SeismicIsolatorElement
+            Return New wElementDataSeismicIsolatorX(ObjInner.SeismicIsolatorElement, Me.OAPIVersionNumberGUI)
         End Get
     End Property
     Public ReadOnly Property BucklingRestrainedBraceElement As cElementDataBucklingRestrainedBraceX Implements cElements.BucklingRestrainedBraceElement
         Get
-            Return ObjInner.BucklingRestrainedBraceElement
+            Return New wElementDataBucklingRestrainedBraceX(ObjInner.BucklingRestrainedBraceElement, Me.OAPIVersionNumberGUI)
         End Get
     End Property
     Public ReadOnly Property FluidDamperElement As cElementDataFluidDamperX Implements cElements.FluidDamperElement
         Get
-            Return ObjInner.FluidDamperElement
+            Return New wElementDataFluidDamperX(ObjInner.FluidDamperElement, Me.OAPIVersionNumberGUI)
         End Get
     End Property
     Public ReadOnly Property SupportSpringElement As cElementDataSupportSpringX Implements cElements.SupportSpringElement
         Get
-            Return ObjInner.SupportSpringElement
+            Return New wElementDataSupportSpringX(ObjInner.SupportSpringElement, Me.OAPIVersionNumberGUI)
         End Get
     End Property
     Public ReadOnly Property DeformationGageBarElement As cDeformationGageDataBarTypeAxialStrainX Implements cElements.DeformationGageBarElement
         Get
-            Return ObjInner.DeformationGageBarElement
+            Return New wDeformationGageDataBarTypeAxialStrainX(ObjInner.DeformationGageBarElement, Me.OAPIVersionNumberGUI)
         End Get
     End Property
     Public ReadOnly Property DeformationGageBeamElement As cDeformationGageDataBeamTypeRotationX Implements cElements.DeformationGageBeamElement
         Get
-            Return ObjInner.DeformationGageBeamElement
+            Return New wDeformationGageDataBeamTypeRotationX(ObjInner.DeformationGageBeamElement, Me.OAPIVersionNumberGUI)
         End Get
     End Property
     Public ReadOnly Property DeformationGageWallElement As cDeformationGageDataWallTypeRotationorShearX Implements cElements.DeformationGageWallElement
         Get
-            Return ObjInner.DeformationGageWallElement
+            Return New wDeformationGageDataWallTypeRotationorShearX(ObjInner.DeformationGageWallElement, Me.OAPIVersionNumberGUI)
         End Get
     End Property
     ''' <summary>
