@@ -668,7 +668,7 @@ Public MustInherit Class cTableBase
 
         Dim myField As New cField(TableKey, key, defaultName, description, isRepeatedAtTableBreaks, isImportable, unitsType, blinkFlag, specialEffect, interactiveDatabaseComboBoxList)
 
-        For Each checkField In m_Fields
+        For Each checkField As cField In m_Fields
             Dim errorMessage As String
             ' Keys and default names must both be unique within the table. A clash throws before
             ' the field is added.
@@ -1808,7 +1808,7 @@ Public MustInherit Class cTableBase
         msg = msg & Wmsg & vbNewLine & vbNewLine
         DBImportErrorLog = DBImportErrorLog & msg
 
-        DBLastImportErrorType = dbLastImportMessage_Error
+        DBLastImportErrorType = dbLastImportMessage_Warning
 
         If Not DBImportOptions.NeverAbortDueToWarnings Then
             If NumberDBImportWarnings >= MaxDBImportWarnings Then
