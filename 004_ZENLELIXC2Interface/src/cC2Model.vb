@@ -848,8 +848,8 @@ Public Class cC2Model
 	End Sub
 
 	''' <summary>
-	''' If the version cannot be determined, construction stops early. m_ImportOptions and
-	''' GraphicsOptions then stay Nothing, and this instance is not registered as the current model.
+	''' If the version cannot be determined, construction stops early. m_ImportOptions then stays
+	''' Nothing, and this instance is not registered as the current model.
 	''' </summary>
 	Public Sub New(ByVal inFileContents As String, Optional inImportOptions As cC2ImportOptions = Nothing)
 
@@ -885,8 +885,6 @@ Public Class cC2Model
 		If m_ImportOptions Is Nothing Then
 			m_ImportOptions = New cC2ImportOptions()
 		End If
-
-		GraphicsOptions = New Graphics.cGraphicsOptions()
 
 		' The most recently constructed model becomes the one the singleton exposes.
 		cC2ModelSingleton.C2Model = Me
@@ -2098,7 +2096,19 @@ Public Class cC2Model
 
 #End Region
 	Public Property FinalCIIJointLocations As Dictionary(Of Integer, sPoint3D)
+	''' <summary>
+	''' Created when first read, so that parsing alone never loads the WPF types the options hold.
+	''' </summary>
 	Public Property GraphicsOptions As Graphics.cGraphicsOptions
+		Get
+			If m_GraphicsOptions Is Nothing Then m_GraphicsOptions = New Graphics.cGraphicsOptions()
+			Return m_GraphicsOptions
+		End Get
+		Set(value As Graphics.cGraphicsOptions)
+			m_GraphicsOptions = value
+		End Set
+	End Property
+	Private m_GraphicsOptions As Graphics.cGraphicsOptions
 	Public Property SuspendGraphicsUpdating As Boolean
 	Public Property HTMLReportTemplateContents As String
 	Public Property HTMLX3DMarkupTemplateContents As String

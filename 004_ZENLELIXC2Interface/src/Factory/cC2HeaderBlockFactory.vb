@@ -71,6 +71,9 @@ Namespace Factory
             V11
             V12
             V13
+            V14
+            V522
+            BBv27
         End Enum
 
         ''' <summary>

@@ -17,6 +17,7 @@ Namespace Graphics
         Enum eViewType
             Line
             Extruded
+            Sketch
         End Enum
 
         ''' <summary>

@@ -102,7 +102,7 @@ Namespace HeaderBlocks
         ' Logging is optional, but a failed read always ends the element with False.
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadInteger" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Node From Number",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Node From Number",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -116,7 +116,7 @@ Namespace HeaderBlocks
       If Not ReadInteger(mySearchString, 13, myElement.NodeToNumber, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadInteger" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Node To Number",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Node To Number",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -128,7 +128,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.DeltaX, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Delta X",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Delta X",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -140,7 +140,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.DeltaY, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Delta Y",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Delta Y",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -152,7 +152,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.DeltaZ, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Delta Z",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Delta Z",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -164,7 +164,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Pipe_OD, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Pipe Outer Diameter",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Pipe Outer Diameter",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -176,7 +176,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Pipe_WallThickness, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Pipe Wall Thickness",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Pipe Wall Thickness",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -187,7 +187,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Pipe_InsulationThickness, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Pipe Insulation Thickness",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Pipe Insulation Thickness",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -199,7 +199,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Pipe_CorrosionAllowance, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Pipe Corrosion Allowance",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Pipe Corrosion Allowance",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -211,7 +211,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Material_Thermal_Value1, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Material Thermal Value 1",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Material Thermal Value 1",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -223,7 +223,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Material_Thermal_Value2, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Material Thermal Value 2",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Material Thermal Value 2",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -235,7 +235,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Material_Thermal_Value3, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Material Thermal Value 3",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Material Thermal Value 3",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -247,7 +247,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Material_Thermal_Value4, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Material Thermal Value 4",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Material Thermal Value 4",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -259,7 +259,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Material_Thermal_Value5, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Material Thermal Value 5",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Material Thermal Value 5",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -271,7 +271,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Material_Thermal_Value6, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Material Thermal Value 6",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Material Thermal Value 6",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -282,7 +282,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Material_Thermal_Value7, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Material Thermal Value 7",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Material Thermal Value 7",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -293,7 +293,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Material_Thermal_Value8, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Material Thermal Value 8",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Material Thermal Value 8",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -305,7 +305,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Material_Thermal_Value9, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Material Thermal Value 9",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Material Thermal Value 9",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -316,7 +316,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Load_Pressure1, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Pressure 1",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Pressure 1",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -327,7 +327,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Load_Pressure2, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Pressure 2",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Pressure 2",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -338,7 +338,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Load_Pressure3, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Pressure 3",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Pressure 3",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -349,7 +349,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Load_Pressure4, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Pressure 4",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Pressure 4",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -360,7 +360,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Load_Pressure5, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Pressure 5",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Pressure 5",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -371,7 +371,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Load_Pressure6, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Pressure 6",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Pressure 6",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -382,7 +382,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Load_Pressure7, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Pressure 7",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Pressure 7",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -393,7 +393,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Load_Pressure8, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Pressure 8",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Pressure 8",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -404,7 +404,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Load_Pressure9, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Pressure 9",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Pressure 9",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -415,7 +415,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Material_Modulus_Cold, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Material Modulus Cold",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Material Modulus Cold",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -426,7 +426,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Material_PoissonRatio, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Material Poisson Ratio",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Material Poisson Ratio",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -437,7 +437,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Material_PipeDensity, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Material Pipe Density",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Material Pipe Density",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -448,7 +448,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Material_InsulationDensity, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Material Insulation Density",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Material Insulation Density",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -459,7 +459,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Material_FluidDensity, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Material Fluid Density",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Material Fluid Density",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -470,7 +470,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Pipe_MinusMillTolerance, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Pipe Minus Mill Tolerance",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Pipe Minus Mill Tolerance",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -481,7 +481,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Pipe_PlusMillTolerance, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Pipe Plus Mill Tolerance",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Pipe Plus Mill Tolerance",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -492,7 +492,7 @@ Namespace HeaderBlocks
       If Not ReadInteger(mySearchString, 13, myElement.Pipe_SeamWeld, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadInteger" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Pipe Seam Weld",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Pipe Seam Weld",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -504,7 +504,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Pipe_HydroPressure, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Pipe Hydro Pressure",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Pipe Hydro Pressure",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -514,7 +514,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Material_Modulus_Hot_Value1, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Modulus Hot Value 1",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Modulus Hot Value 1",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -525,7 +525,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Material_Modulus_Hot_Value2, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Modulus Hot Value 2",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Modulus Hot Value 2",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -536,7 +536,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Material_Modulus_Hot_Value3, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Modulus Hot Value 3",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Modulus Hot Value 3",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -547,7 +547,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Material_Modulus_Hot_Value4, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Modulus Hot Value 4",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Modulus Hot Value 4",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -558,7 +558,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Material_Modulus_Hot_Value5, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Modulus Hot Value 5",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Modulus Hot Value 5",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -569,7 +569,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Material_Modulus_Hot_Value6, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Modulus Hot Value 6",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Modulus Hot Value 6",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -580,7 +580,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Material_Modulus_Hot_Value7, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Modulus Hot Value 7",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Modulus Hot Value 7",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -591,7 +591,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Material_Modulus_Hot_Value8, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Modulus Hot Value 8",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Modulus Hot Value 8",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -602,7 +602,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Material_Modulus_Hot_Value9, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Modulus Hot Value 9",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Modulus Hot Value 9",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -613,7 +613,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Pipe_wLFactor, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Pipe wL Factor",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Pipe wL Factor",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -625,7 +625,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Pipe_ElementOrientationAngle_ToEnd, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Pipe Element Orientation Angle - To End",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Pipe Element Orientation Angle - To End",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -636,7 +636,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Pipe_ElementOrientationAngle_FromEnd, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Pipe Element Orientation Angle - From End",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Pipe Element Orientation Angle - From End",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -647,7 +647,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Pipe_CladdingThickness, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Pipe Cladding Thickness",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Pipe Cladding Thickness",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -658,7 +658,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Pipe_CladdingDensity, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Pipe Cladding Density",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Pipe Cladding Density",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -670,7 +670,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Pipe_InsulationAndCladding_WeightPerLength, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Pipe Insulation and Cladding - Weight Per Length",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Pipe Insulation and Cladding - Weight Per Length",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -682,7 +682,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Pipe_RefractoryThickness, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Pipe Refractory Thickness",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Pipe Refractory Thickness",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -693,7 +693,7 @@ Namespace HeaderBlocks
       If Not ReadDouble(mySearchString, 13, myElement.Pipe_RefractoryDensity, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadDouble" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Pipe Refractory Density",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Pipe Refractory Density",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -705,7 +705,7 @@ Namespace HeaderBlocks
       If Not ReadInteger(mySearchString, 10, myElement.Pipe_NameLength, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadInteger" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Pipe Name length",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Pipe Name length",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -721,7 +721,7 @@ Namespace HeaderBlocks
       If Not ReadString(mySearchString, 1, "", mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadString" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read space before Pipe Name",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read space before Pipe Name",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -737,7 +737,7 @@ Namespace HeaderBlocks
         If Not ReadString(mySearchString, myElement.Pipe_NameLength, myElement.Pipe_Name, mySearchString) Then
           If inGraphicalLoggingEnabled Then
             'Log that the "ReadString" function has failed
-            cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Pipe Name",
+            cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Pipe Name",
                                   eMessageLevel.Error,
                                   inMessageFormat)
           End If
@@ -754,7 +754,7 @@ Namespace HeaderBlocks
         If Not ReadInteger(mySearchString, 10, myElement.Line_NameLength, mySearchString) Then
           If inGraphicalLoggingEnabled Then
             'Log that the "ReadInteger" function has failed
-            cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Line Name length",
+            cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Line Name length",
                                   eMessageLevel.Error,
                                   inMessageFormat)
           End If
@@ -771,7 +771,7 @@ Namespace HeaderBlocks
         If Not ReadString(mySearchString, 1, "", mySearchString) Then
           If inGraphicalLoggingEnabled Then
             'Log that the "ReadString" function has failed
-            cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read space before Line Name",
+            cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read space before Line Name",
                                   eMessageLevel.Error,
                                   inMessageFormat)
           End If
@@ -784,7 +784,7 @@ Namespace HeaderBlocks
           If Not ReadString(mySearchString, myElement.Line_NameLength, myElement.Line_Name, mySearchString) Then
             If inGraphicalLoggingEnabled Then
               'Log that the "ReadString" function has failed
-              cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Line Name",
+              cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Line Name",
                                     eMessageLevel.Error,
                                     inMessageFormat)
             End If
@@ -803,7 +803,7 @@ Namespace HeaderBlocks
         If Not ReadInteger(mySearchString, 13, myElement.Line_Color, mySearchString) Then
           If inGraphicalLoggingEnabled Then
             'Log that the "ReadInteger" function has failed
-            cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Line Color",
+            cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Line Color",
                                   eMessageLevel.Error,
                                   inMessageFormat)
           End If
@@ -815,7 +815,7 @@ Namespace HeaderBlocks
           If Not ReadInteger(mySearchString, 13, myElement.Line_Visibility, mySearchString) Then
             If inGraphicalLoggingEnabled Then
               'Log that the "ReadInteger" function has failed
-              cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Line Visibility",
+              cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Line Visibility",
                                     eMessageLevel.Error,
                                     inMessageFormat)
             End If
@@ -830,7 +830,7 @@ Namespace HeaderBlocks
       If Not ReadInteger(mySearchString, 13, myElement.Auxiliary_BendPointer, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadInteger" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Auxiliary Bend Pointer",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Auxiliary Bend Pointer",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -841,7 +841,7 @@ Namespace HeaderBlocks
       If Not ReadInteger(mySearchString, 13, myElement.Auxiliary_RigidElementPointer, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadInteger" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Auxiliary Rigid Element Pointer",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Auxiliary Rigid Element Pointer",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -852,7 +852,7 @@ Namespace HeaderBlocks
       If Not ReadInteger(mySearchString, 13, myElement.Auxiliary_ExpansionJointPointer, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadInteger" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Auxiliary Expansion Joint Pointer",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Auxiliary Expansion Joint Pointer",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -863,7 +863,7 @@ Namespace HeaderBlocks
       If Not ReadInteger(mySearchString, 13, myElement.Auxiliary_RestraintPointer, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadInteger" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Auxiliary Restraint Pointer",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Auxiliary Restraint Pointer",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -874,7 +874,7 @@ Namespace HeaderBlocks
       If Not ReadInteger(mySearchString, 13, myElement.Auxiliary_DisplacementPointer, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadInteger" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Auxiliary Dispalcement Pointer",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Auxiliary Dispalcement Pointer",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -885,7 +885,7 @@ Namespace HeaderBlocks
       If Not ReadInteger(mySearchString, 13, myElement.Auxiliary_ForceMomentPointer, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadInteger" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Auxiliary Force Moment Pointer",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Auxiliary Force Moment Pointer",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -896,7 +896,7 @@ Namespace HeaderBlocks
       If Not ReadInteger(mySearchString, 13, myElement.Auxiliary_UniformLoadPointer, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadInteger" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Auxiliary Uniform Load Pointer",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Auxiliary Uniform Load Pointer",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -907,7 +907,7 @@ Namespace HeaderBlocks
       If Not ReadInteger(mySearchString, 13, myElement.Auxiliary_WindLoadPointer, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadInteger" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Auxiliary Wind Load Pointer",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Auxiliary Wind Load Pointer",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -918,7 +918,7 @@ Namespace HeaderBlocks
       If Not ReadInteger(mySearchString, 13, myElement.Auxiliary_ElementOffsetPointer, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadInteger" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Auxiliary Element Offset Pointer",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Auxiliary Element Offset Pointer",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -929,7 +929,7 @@ Namespace HeaderBlocks
       If Not ReadInteger(mySearchString, 13, myElement.Auxiliary_AllowableStressPointer, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadInteger" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Auxiliary Allowable Stress Pointer",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Auxiliary Allowable Stress Pointer",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -940,7 +940,7 @@ Namespace HeaderBlocks
       If Not ReadInteger(mySearchString, 13, myElement.Auxiliary_IntersectionPointer, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadInteger" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Auxiliary Intersection Pointer",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Auxiliary Intersection Pointer",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -951,7 +951,7 @@ Namespace HeaderBlocks
       If Not ReadInteger(mySearchString, 13, myElement.Auxiliary_NodeNamePointer, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadInteger" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Auxiliary Node Name Pointer",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Auxiliary Node Name Pointer",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -963,7 +963,7 @@ Namespace HeaderBlocks
       If Not ReadInteger(mySearchString, 13, myElement.Auxiliary_ReducerPointer, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadInteger" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Auxiliary Reducer Pointer",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Auxiliary Reducer Pointer",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -976,7 +976,7 @@ Namespace HeaderBlocks
       If Not ReadInteger(mySearchString, 13, myElement.Auxiliary_FlangePointer, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadInteger" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Auxiliary Flange Pointer",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Auxiliary Flange Pointer",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If
@@ -987,7 +987,7 @@ Namespace HeaderBlocks
       If Not ReadInteger(mySearchString, 13, myElement.Auxiliary_NozzleEquipmentCheckPointer, mySearchString) Then
         If inGraphicalLoggingEnabled Then
           'Log that the "ReadInteger" function has failed
-          cLogManager.LogManager.AddMessage($"Element {myElement} - Unable to read Auxiliary Nozzle Equipment Check Pointer",
+          cLogManager.LogManager.AddMessage($"Element {myElementNumber} - Unable to read Auxiliary Nozzle Equipment Check Pointer",
                                 eMessageLevel.Error,
                                 inMessageFormat)
         End If

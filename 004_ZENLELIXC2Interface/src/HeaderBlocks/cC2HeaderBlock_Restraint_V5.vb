@@ -29,6 +29,10 @@ Public Class cC2HeaderBlock_Restraint_V5
         If Not ParseHeaderBlockContents Then
             If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Parsing based on fixed width format failed. Will attempt to parse based on white space separators.", eMessageLevel.Info, inMessageFormat)
 
+            ' Restraints read before the failed record are dropped, as the second attempt reads
+            ' the whole block again.
+            Restraints.Clear()
+
             'previous attempt failed, check if parsing based on white space separators is ok
             ParseHeaderBlockContents = ParseHeaderBlockContents_WhiteSpaceSeparators(inGraphicalLoggingEnabled, inMessageFormat)
             If ParseHeaderBlockContents Then

@@ -125,10 +125,11 @@ Namespace HeaderBlocks
                 Return False
             End If
 
-            ' Sets a starting value of 0.0 before parsing. The result of ParseDouble is not
-            ' checked, so an unreadable offset does not stop the parse.
+            ' Sets a starting value of 0.0 before parsing. The result of TryParseDouble is not
+            ' checked, so an unreadable offset, a blank one included, gives 0.0 and does not stop
+            ' the parse.
             UnitsData.Conversion_TemperatureOffset = 0.0
-            cHelper.ParseDouble(sTemperatureOffset, UnitsData.Conversion_TemperatureOffset)
+            cHelper.TryParseDouble(sTemperatureOffset, UnitsData.Conversion_TemperatureOffset)
 
 
             ' Pressure conversion factor (I12)
