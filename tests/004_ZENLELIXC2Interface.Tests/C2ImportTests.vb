@@ -1,6 +1,6 @@
 ' Tests of part 004: the CII import jobs 004-J1..J6 run as the host runs them (New cC2Model,
-' VersionDetermined, ParseC2Model), then the rules those jobs rest on. Data/two_chains.cii holds
-' five elements in two chains (10-20-30-40 and 30-50-60), a bend, a restraint, the UNITS block and
+' VersionDetermined, ParseC2Model), then the rules those jobs rest on. The example's sample.cii
+' (examples/004_ZENLELIXC2Interface) holds five elements in two chains (10-20-30-40 and 30-50-60), a bend, a restraint, the UNITS block and
 ' a COORDS block that puts node 10 at (100, 200, 300); the other cases are edits of it.
 Imports System.IO
 Imports Xunit
@@ -15,7 +15,7 @@ Imports ZENLELIX.PropGrid.Logger
 Public Class C2ImportTests
 
     Private Shared ReadOnly SampleText As String =
-        New StreamReader(GetType(C2ImportTests).Assembly.GetManifestResourceStream("two_chains.cii")).ReadToEnd()
+        New StreamReader(GetType(C2ImportTests).Assembly.GetManifestResourceStream("sample.cii")).ReadToEnd()
 
 #Region "Helpers"
 
@@ -23,7 +23,7 @@ Public Class C2ImportTests
     ''' Does the host's part. Returns whether the version was determined and the parse succeeded.
     ''' </summary>
     Private Shared Function Import(inText As String, ByRef outModel As cC2Model, Optional inIgnoreCoordinates As Boolean = False) As Boolean
-        Dim Options As New cC2ImportOptions("two_chains.cii") With {.IgnoreCoordinateBlockData = inIgnoreCoordinates}
+        Dim Options As New cC2ImportOptions("sample.cii") With {.IgnoreCoordinateBlockData = inIgnoreCoordinates}
         outModel = New cC2Model(inText, Options)
         Return outModel.VersionDetermined AndAlso outModel.ParseC2Model()
     End Function
