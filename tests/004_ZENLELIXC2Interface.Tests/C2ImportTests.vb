@@ -1,7 +1,8 @@
 ' Tests of part 004: the CII import jobs 004-J1..J6 run as the host runs them (New cC2Model,
 ' VersionDetermined, ParseC2Model), then the rules those jobs rest on. The example's sample.cii
-' (examples/004_ZENLELIXC2Interface) holds five elements in two chains (10-20-30-40 and 30-50-60), a bend, a restraint, the UNITS block and
-' a COORDS block that puts node 10 at (100, 200, 300); the other cases are edits of it.
+' (examples/004_ZENLELIXC2Interface) holds five elements in two chains (10-20-30-40 and
+' 30-50-60), a bend, a restraint, the UNITS block and a COORDS block that puts node 10 at
+' (100, 200, 300); the other cases are edits of it.
 Imports System.IO
 Imports Xunit
 Imports ZENLELIX.C2Interface
