@@ -18,8 +18,9 @@ End Class
 
 ''' <summary>
 ''' The example plays the host program: it holds a small model in memory, registers its beam
-''' table, sets the hooks the table calls, exports the table to text and XML, prints the API
-''' source the table generates, and imports beams from a data file with one bad value.
+''' table, sets the hooks the table calls, exports the table to text, an Excel workbook and XML,
+''' prints the API source the table generates, and imports beams from a data file with one bad
+''' value.
 ''' </summary>
 Public Module Model
 
@@ -42,6 +43,43 @@ Public Module Model
         Return True
     End Function
 
+    ''' <summary>
+    ''' The host's part of the Excel export: a workbook whose sheet holds the table's headings in
+    ''' rows 1 to 3 (table name, field names, database units), the records that FillTable writes
+    ''' in full batches and the rows of the last batch that it leaves in DBExcelArray. Saves the
+    ''' workbook as fileName.
+    ''' </summary>
+    Public Sub ExportExcel(table As cTableBase, fileName As String)
+        Dim book As Object = CreateObject("Excel.Application").Workbooks.Add()
+        DBExcelSheet = book.Worksheets(1)
+        DBExcelSheet.Name = table.ExcelName
+        table.NumExcelCols = table.Fields.Count
+        table.DBnfield = table.Fields.Count
+        table.DBExcelFieldName = {""}.Concat(table.Fields.Select(Function(f) f.Name)).ToArray()
+        DBExcelSheet.Cells(1, 1).Value = "TABLE:  " & table.TableName
+        Dim units = xApplication.ObjectModel.DatabaseUnits
+        For Each myField In table.Fields
+            DBExcelSheet.Cells(2, myField.FieldNumber).Value = myField.Name
+            Select Case myField.UnitsType
+                Case cDisplayUnit.eType.Length : DBExcelSheet.Cells(3, myField.FieldNumber).Value = units.Length.ToString()
+                Case cDisplayUnit.eType.Force : DBExcelSheet.Cells(3, myField.FieldNumber).Value = units.Force.ToString()
+            End Select
+        Next myField
+        table.ExcelRow = 0
+        table.ExcelExportRowOffset = 0
+        table.FillTable(exportExcel_DB)
+        If table.ExcelRow > 0 Then
+            Dim recArray(table.ExcelRow - 1, table.NumExcelCols - 1) As Object
+            For row = 1 To table.ExcelRow
+                For k = 1 To table.NumExcelCols
+                    recArray(row - 1, k - 1) = table.DBExcelArray(k, row)
+                Next k
+            Next row
+            EndOfRecordForExcel(table.ExcelExportRowOffset, table.ExcelRow, table.NumExcelCols, recArray)
+        End If
+        book.SaveAs(fileName)
+    End Sub
+
     Sub Main()
         CallBackDefinitions.GetTextFileMaxCharacters = AddressOf GetTextFileMaxCharacters
         CallBackDefinitions.GetSpecialImportTranslationByIndex = AddressOf GetSpecialImportTranslationByIndex
@@ -63,6 +101,13 @@ Public Module Model
         Console.WriteLine()
         Console.WriteLine("== Text export ==")
         Console.Write(text.ToString())
+
+        ' Excel export
+        Dim workbook As String = Path.Combine(Path.GetTempPath(), "RenlaVanExample.xml")
+        ExportExcel(table, workbook)
+        Console.WriteLine()
+        Console.WriteLine("== Excel export ==")
+        Console.WriteLine("Workbook: " & workbook)
 
         ' XML export, values in the export units (the model's units, length in ft)
         cTableBase.SetExportUnits(False)

@@ -49,17 +49,11 @@ Public Class JobTests
 
     <Fact>
     Public Sub J3_ExportExcel()
-        Dim excel As Object = CreateObject("Excel.Application")
-        Dim book As Object = excel.Workbooks.Add()
-        DBExcelSheet = book.Worksheets(1)
-        DBExcelSheet.Name = Table.ExcelName
-        Table.NumExcelCols = 3
-        Table.DBnfield = 3
-        Table.DBExcelFieldName = {"", "Beam", "Span Length", "Point Load"}
+        ' three rows in batches of two: a full batch, then a part batch that the host writes
+        Model.Beams.Add(New Beam("B3", 300.25, 20))
         Table.ExcelMaxExportedRowsAtATime = 2
-        Table.FillTable(exportExcel_DB)
         Dim fileName As String = Path.Combine(Folder, "Beams.xml")
-        book.SaveAs(fileName)
+        ExportExcel(Table, fileName)
 
         Dim ss As XNamespace = "urn:schemas-microsoft-com:office:spreadsheet"
         Dim sheet = XDocument.Load(fileName).Root.Element(ss + "Worksheet")
@@ -67,7 +61,8 @@ Public Class JobTests
         Dim rows = sheet.Descendants(ss + "Row").Select(
             Function(r) r.Attribute(ss + "Index").Value & ":" &
                         String.Join(",", r.Descendants(ss + "Data").Select(Function(d) d.Attribute(ss + "Type").Value & "=" & d.Value)))
-        Assert.Equal({"4:String=B1,Number=240,Number=12.5", "5:String=B2,Number=180,Number=8"}, rows)
+        Assert.Equal({"1:String=TABLE:  Beam Properties", "2:String=Beam,String=Span Length,String=Point Load", "3:String=inch,String=kip",
+                      "4:String=B1,Number=240,Number=12.5", "5:String=B2,Number=180,Number=8", "6:String=B3,Number=300.25,Number=20"}, rows)
     End Sub
 
     <Fact>
