@@ -1999,14 +1999,31 @@ Public Class cC2Model
 	''' Blocks until the window closes and returns its dialog result.
 	''' </summary>
 	Public Function ShowFormWithGraphicsOfParsedModel() As Boolean
+		WriteHTMLReport()
 		Dim frmParsed = New Forms.fC2Model_Parsed() With {.C2Model = Me}
 		Return frmParsed.ShowDialog().Value
 	End Function
 
 	Public Function ShowFormWithGraphicsOfConvertedModel() As Boolean
+		WriteHTMLReport()
 		Dim frmConverted = New Forms.fC2Model_Converted() With {.C2Model = Me}
 		Return frmConverted.ShowDialog().Value
 	End Function
+
+	''' <summary>
+	''' Writes the File Contents page that the forms show: the ToHTML of every parsed header block, in
+	''' file order, at the placeholder of the report template, saved as the import file's path plus
+	''' ".html".
+	''' </summary>
+	Public Sub WriteHTMLReport()
+		Dim blocks As cC2HeaderBlock() = {m_HeaderBlock_Version, m_HeaderBlock_Control, m_HeaderBlock_Elements, m_HeaderBlock_Bends,
+			m_HeaderBlock_Rigid, m_HeaderBlock_ExpansionJoint, m_HeaderBlock_Restraint, m_HeaderBlock_Displacement,
+			m_HeaderBlock_ForceMoment, m_HeaderBlock_Uniform, m_HeaderBlock_Wind, m_HeaderBlock_Offsets, m_HeaderBlock_Allowables,
+			m_HeaderBlock_SIFTees, m_HeaderBlock_Reducers, m_HeaderBlock_Flanges, m_HeaderBlock_Equipment, m_HeaderBlock_Misc,
+			m_HeaderBlock_UnitConversionData, m_HeaderBlock_CoordinateData}
+		Dim contents As String = String.Concat(blocks.Where(Function(b) b IsNot Nothing).Select(Function(b) b.ToHTML()))
+		IO.File.WriteAllText(ImportOptions.CIIFileToImport & ".html", HTMLReportTemplateContents.Replace("<!--CII_BLOCKS-->", contents))
+	End Sub
 
 	''' <summary>
 	''' Rebuilds the node groups on every call and replaces NodeGroups. Coordinates are in the

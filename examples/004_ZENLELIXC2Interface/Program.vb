@@ -1,5 +1,6 @@
 ' Example for part 004: does the host's part of a CII import. It reads the CII neutral file named
-' on the command line, parses it, and prints every node's X, Y and Z and the errors of the parse log.
+' on the command line, parses it, prints every node's X, Y and Z, writes the File Contents page
+' that the forms show, and prints the errors of the parse log.
 Imports System.Globalization
 Imports ZENLELIX.C2Interface
 Imports ZENLELIX.PropGrid.Logger
@@ -22,6 +23,8 @@ Module Program
                 Console.WriteLine(String.Format(CultureInfo.InvariantCulture, "Node {0}: X = {1}, Y = {2}, Z = {3}",
                                                 Node.Key, Node.Value.X, Node.Value.Y, Node.Value.Z))
             Next
+            Model.WriteHTMLReport()
+            Console.WriteLine($"File Contents page: {FilePath}.html")
         End If
 
         Dim ParseLog As cLog = cLogManager.LogManager.Logs.Last()

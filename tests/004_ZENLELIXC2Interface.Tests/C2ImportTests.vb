@@ -139,22 +139,22 @@ Public Class C2ImportTests
     End Sub
 
     <Fact>
-    Public Sub J5_EveryBlockWritesItsHtml()
+    Public Sub J5_WritesTheFileContentsPage()
         Dim Model As cC2Model = Nothing
         Assert.True(Import(SampleText, Model))
+        Model.ImportOptions.CIIFileToImport = Path.Combine(Path.GetTempPath(), "sample.cii")
+        Model.WriteHTMLReport()
 
-        Dim Blocks As cC2HeaderBlock() = {Model.HeaderBlock_Version, Model.HeaderBlock_Control, Model.HeaderBlock_Elements, Model.HeaderBlock_Bends,
-            Model.HeaderBlock_Rigid, Model.HeaderBlock_ExpansionJoint, Model.HeaderBlock_Restraint, Model.HeaderBlock_Displacement,
-            Model.HeaderBlock_ForceMoment, Model.HeaderBlock_Uniform, Model.HeaderBlock_Wind, Model.HeaderBlock_Offsets,
-            Model.HeaderBlock_Allowables, Model.HeaderBlock_SIFTees, Model.HeaderBlock_Reducers, Model.HeaderBlock_Flanges,
-            Model.HeaderBlock_Equipment, Model.HeaderBlock_Misc, Model.HeaderBlock_UnitConversionData, Model.HeaderBlock_CoordinateData}
-        For Each Block In Blocks
-            Assert.StartsWith("<h1 id=""block_", Block.ToHTML())
-        Next
-        Assert.Contains("<td>LINE-1</td>", Model.HeaderBlock_Elements.ToHTML())
-        Assert.Contains("<td>10</td><td>100</td><td>200</td><td>300</td>", Model.HeaderBlock_CoordinateData.ToHTML())
-
-        Assert.Contains("<!--CII_BLOCKS-->", Model.HTMLReportTemplateContents)
+        Dim Page As String = File.ReadAllText(Model.ImportOptions.CIIFileToImport & ".html")
+        Dim Blocks As String = Page.Substring(Page.IndexOf("<!-- The ToHTML of each header block goes here. -->"))
+        Assert.StartsWith("<!DOCTYPE html>", Page)
+        Assert.EndsWith("</html>", Page.TrimEnd())
+        Assert.DoesNotContain("<!--CII_BLOCKS-->", Page)
+        Assert.Contains("<td id=""restraint_1_1"">id(1)(1)</td><td>10</td><td>1</td>", Blocks)
+        Assert.Contains("<td>10</td><td>100</td><td>200</td><td>300</td>", Blocks)
+        Assert.Equal({"version", "control", "elements", "bend", "rigid", "expjt", "restraint", "displmnt", "forcmnt", "uniform", "wind",
+                      "offsets", "allowbls", "sifandtees", "reducers", "flanges", "equipmnt", "miscel_1", "units", "coords"},
+                     Text.RegularExpressions.Regex.Matches(Blocks, "<h1 id=""block_(\w+)""").Cast(Of Text.RegularExpressions.Match).Select(Function(m) m.Groups(1).Value))
         Assert.Contains("<!--CII_X3D_SHAPES-->", Model.HTMLX3DMarkupTemplateContents)
     End Sub
 
