@@ -1,11 +1,13 @@
-' Stand-in for the Perform3D program's lists of materials, cross sections, strength sections,
-' components and element data, and for its analysis results. Each Add method keeps the item it is
-' given, each getter hands back the names of the items that its Add methods kept, and every other
-' member returns 0 (the stand-in runs no analysis, so its results are empty).
+' Stand-in for the Perform3D program's lists of materials, cross sections, strength sections and
+' components, and for its analysis results. Each Add method keeps the item it is given, each getter
+' hands back the names of the items that its Add methods kept, and every other member (those of the
+' analysis results) refuses: the stand-in runs no analysis, so it holds no analysis series to select,
+' and each Read, with none selected, gives 0 rows, 0 columns and an empty array.
 Imports System.Reflection
 Imports System.Runtime.InteropServices
 Imports System.Runtime.Remoting.Messaging
 Imports System.Runtime.Remoting.Proxies
+Imports Perform3Dv1
 
 Public Class Catalog
     Inherits RealProxy
@@ -51,7 +53,7 @@ Public Class Catalog
     Public Overrides Function Invoke(msg As IMessage) As IMessage
         Dim c = DirectCast(msg, IMethodCallMessage)
         Dim args = c.Args, params = c.MethodBase.GetParameters()
-        Dim listName As String = Nothing
+        Dim listName As String = Nothing, code = eReturnCode.NoError
         If m_ListOf.TryGetValue(c.MethodName, listName) Then
             If Not m_Lists.ContainsKey(listName) Then m_Lists(listName) = New List(Of Dictionary(Of String, Object))
             Dim items = m_Lists(listName)
@@ -65,7 +67,10 @@ Public Class Catalog
                 args(0) = names.Length
                 args(1) = names
             End If
+        Else
+            code = eReturnCode.UnspecifiedError
+            If c.MethodName.StartsWith("Read") Then args(0) = 0 : args(1) = 0 : args(2) = New String() {}
         End If
-        Return New ReturnMessage(0, args, args.Length, c.LogicalCallContext, c)
+        Return New ReturnMessage(CInt(code), args, args.Length, c.LogicalCallContext, c)
     End Function
 End Class

@@ -1,5 +1,8 @@
 ' Stand-in for the Perform3D program's structure model: the model with its nodes, constraints,
-' mass patterns, element groups and elements, kept in memory; its other lists are kept by Catalog.
+' mass patterns, element groups and elements, kept in memory, and for its per-type element data,
+' which lists the elements that hold a property; its other lists are kept by Catalog.
+Imports System.Runtime.Remoting.Messaging
+Imports System.Runtime.Remoting.Proxies
 Imports Perform3Dv1
 
 Public Class Model
@@ -10,10 +13,11 @@ Public Class Model
         Public Restraints(5) As Boolean
     End Class
     Private Class Group
-        Public Name As String
+        Public Name As String, Type As eElementType, Gage As eGageType
     End Class
     Private Class Element
         Public Number As Integer, Group As Group, Nodes As Integer()
+        Public PropertySet As Integer, ComponentGroupType As eElementComponentGroupType, ComponentType As Integer
     End Class
 
     Friend Name As String = ""
@@ -45,8 +49,10 @@ Public Class Model
         Return Open(ModelName)
     End Function
 
-    ''' <summary>The stand-in keeps no model files, so the model opens empty.</summary>
+    ''' <summary>The stand-in keeps no model files, so the model opens empty; a model folder that does
+    ''' not exist is refused and the current model kept.</summary>
     Public Function OpenExistingModel(ModelName As String, ModelFolder As String) As Integer Implements cStructureModel.OpenExistingModel
+        If Not IO.Directory.Exists(ModelFolder) Then Return Result(False)
         Remember(RecentFolders, ModelFolder)
         Return Open(ModelName)
     End Function
@@ -192,7 +198,7 @@ Public Class Model
 
     Public Function AddNewElementGroup(Groupname As String, BetaKFactor As Double, GroupType As eElementType, NLGeomType As eNLGeomType, ByRef OutElementGroupIndex As Integer, Optional GageType As eGageType = eGageType.None) As Integer Implements cGroups.AddNewElementGroup
         If FindGroup(Groupname) IsNot Nothing Then Return Result(False)
-        m_Groups.Add(New Group With {.Name = Groupname})
+        m_Groups.Add(New Group With {.Name = Groupname, .Type = GroupType, .Gage = GageType})
         OutElementGroupIndex = m_Groups.Count
         Return 0
     End Function
@@ -263,28 +269,91 @@ Public Class Model
         Return Result(m_Elements.RemoveAll(Function(e) e.Number = ElementNumber) > 0)
     End Function
 
+    ''' <summary>The element whose PropertySet, ComponentGroupType and ComponentType are read and set.</summary>
     Public Property CurrentElementNumber As Integer Implements cElements.CurrentElementNumber
+
+    Private Function CurrentElement() As Element
+        Dim e = m_Elements.Find(Function(x) x.Number = CurrentElementNumber)
+        If e Is Nothing Then Throw New InvalidOperationException("No element has the current element number " & CurrentElementNumber & ".")
+        Return e
+    End Function
+
     Public Property PropertySet As Integer Implements cElements.PropertySet
+        Get
+            Return CurrentElement().PropertySet
+        End Get
+        Set(value As Integer)
+            CurrentElement().PropertySet = value
+        End Set
+    End Property
+
     Public Property ComponentGroupType As eElementComponentGroupType Implements cElements.ComponentGroupType
+        Get
+            Return CurrentElement().ComponentGroupType
+        End Get
+        Set(value As eElementComponentGroupType)
+            CurrentElement().ComponentGroupType = value
+        End Set
+    End Property
+
     Public Property ComponentType As Integer Implements cElements.ComponentType
+        Get
+            Return CurrentElement().ComponentType
+        End Get
+        Set(value As Integer)
+            CurrentElement().ComponentType = value
+        End Set
+    End Property
 
     Public Function ModifyElementOrientationAndTwistAngle(ElementNumber As Integer, Orientation As eOrientation, Angle As Double) As Integer Implements cElements.ModifyElementOrientationAndTwistAngle
         Return Result(m_Elements.Exists(Function(e) e.Number = ElementNumber))
     End Function
 
-    Public ReadOnly Property SimpleBarElement As cElementDataSimpleBarX = Catalog.Create(Of cElementDataSimpleBarX)(m_Lists) Implements cElements.SimpleBarElement
-    Public ReadOnly Property FrameElement As cElementDataBeamColumnBraceOtherFrameX = Catalog.Create(Of cElementDataBeamColumnBraceOtherFrameX)(m_Lists) Implements cElements.FrameElement
-    Public ReadOnly Property PanelZoneElement As cElementDataPanelZoneX = Catalog.Create(Of cElementDataPanelZoneX)(m_Lists) Implements cElements.PanelZoneElement
-    Public ReadOnly Property ShearWallElement As cElementDataShearWallX = Catalog.Create(Of cElementDataShearWallX)(m_Lists) Implements cElements.ShearWallElement
-    Public ReadOnly Property GeneralWallElement As cElementDataGeneralWallX = Catalog.Create(Of cElementDataGeneralWallX)(m_Lists) Implements cElements.GeneralWallElement
-    Public ReadOnly Property SlabOrShellElement As cElementDataSlabOrShellWallX = Catalog.Create(Of cElementDataSlabOrShellWallX)(m_Lists) Implements cElements.SlabOrShellElement
-    Public ReadOnly Property InfillPanelElement As cElementDataInfillPanelX = Catalog.Create(Of cElementDataInfillPanelX)(m_Lists) Implements cElements.InfillPanelElement
-    Public ReadOnly Property SeismicIsolatorElement As cElementDataSeismicIsolatorX = Catalog.Create(Of cElementDataSeismicIsolatorX)(m_Lists) Implements cElements.SeismicIsolatorElement
-    Public ReadOnly Property BucklingRestrainedBraceElement As cElementDataBucklingRestrainedBraceX = Catalog.Create(Of cElementDataBucklingRestrainedBraceX)(m_Lists) Implements cElements.BucklingRestrainedBraceElement
-    Public ReadOnly Property FluidDamperElement As cElementDataFluidDamperX = Catalog.Create(Of cElementDataFluidDamperX)(m_Lists) Implements cElements.FluidDamperElement
-    Public ReadOnly Property SupportSpringElement As cElementDataSupportSpringX = Catalog.Create(Of cElementDataSupportSpringX)(m_Lists) Implements cElements.SupportSpringElement
-    Public ReadOnly Property DeformationGageBarElement As cDeformationGageDataBarTypeAxialStrainX = Catalog.Create(Of cDeformationGageDataBarTypeAxialStrainX)(m_Lists) Implements cElements.DeformationGageBarElement
-    Public ReadOnly Property DeformationGageBeamElement As cDeformationGageDataBeamTypeRotationX = Catalog.Create(Of cDeformationGageDataBeamTypeRotationX)(m_Lists) Implements cElements.DeformationGageBeamElement
-    Public ReadOnly Property DeformationGageWallElement As cDeformationGageDataWallTypeRotationorShearX = Catalog.Create(Of cDeformationGageDataWallTypeRotationorShearX)(m_Lists) Implements cElements.DeformationGageWallElement
+    ''' <summary>A per-type element data object: it lists the elements in groups of its types (for a
+    ''' deformation gage, of its gage type) that hold a property, i.e. whose ComponentGroupType is set.</summary>
+    Private Class ElementData
+        Inherits RealProxy
+
+        Private ReadOnly m_Model As Model, m_Gage As eGageType, m_Types As eElementType()
+
+        Public Shared Function Create(Of T)(model As Model, gage As eGageType, ParamArray types As eElementType()) As T
+            Return DirectCast(New ElementData(GetType(T), model, gage, types).GetTransparentProxy(), T)
+        End Function
+
+        Private Sub New(api As Type, model As Model, gage As eGageType, types As eElementType())
+            MyBase.New(api)
+            m_Model = model : m_Gage = gage : m_Types = types
+        End Sub
+
+        ''' <summary>NumberProperties gives the number of rows; PropertyParameters gives per row the group
+        ''' name, the element number, the property type (the component group type's name and the
+        ''' component type's number, e.g. "Compound 2") and the property (the property set's number).</summary>
+        Public Overrides Function Invoke(msg As IMessage) As IMessage
+            Dim c = DirectCast(msg, IMethodCallMessage), args = c.Args
+            Dim rows = m_Model.m_Elements.Where(Function(e) e.ComponentGroupType <> 0 AndAlso m_Types.Contains(e.Group.Type) AndAlso e.Group.Gage = m_Gage).ToArray()
+            If c.MethodName = "NumberProperties" Then Return New ReturnMessage(rows.Length, args, args.Length, c.LogicalCallContext, c)
+            args(0) = rows.Length
+            args(1) = rows.Select(Function(e) e.Group.Name).ToArray()
+            args(2) = rows.Select(Function(e) CStr(e.Number)).ToArray()
+            args(3) = rows.Select(Function(e) e.ComponentGroupType.ToString() & " " & e.ComponentType).ToArray()
+            args(4) = rows.Select(Function(e) CStr(e.PropertySet)).ToArray()
+            Return New ReturnMessage(0, args, args.Length, c.LogicalCallContext, c)
+        End Function
+    End Class
+
+    Public ReadOnly Property SimpleBarElement As cElementDataSimpleBarX = ElementData.Create(Of cElementDataSimpleBarX)(Me, eGageType.None, eElementType.SimpleBar) Implements cElements.SimpleBarElement
+    Public ReadOnly Property FrameElement As cElementDataBeamColumnBraceOtherFrameX = ElementData.Create(Of cElementDataBeamColumnBraceOtherFrameX)(Me, eGageType.None, eElementType.Beam, eElementType.Column, eElementType.BraceOtherFrame) Implements cElements.FrameElement
+    Public ReadOnly Property PanelZoneElement As cElementDataPanelZoneX = ElementData.Create(Of cElementDataPanelZoneX)(Me, eGageType.None, eElementType.PanelZone) Implements cElements.PanelZoneElement
+    Public ReadOnly Property ShearWallElement As cElementDataShearWallX = ElementData.Create(Of cElementDataShearWallX)(Me, eGageType.None, eElementType.ShearWall) Implements cElements.ShearWallElement
+    Public ReadOnly Property GeneralWallElement As cElementDataGeneralWallX = ElementData.Create(Of cElementDataGeneralWallX)(Me, eGageType.None, eElementType.GeneralWall) Implements cElements.GeneralWallElement
+    Public ReadOnly Property SlabOrShellElement As cElementDataSlabOrShellWallX = ElementData.Create(Of cElementDataSlabOrShellWallX)(Me, eGageType.None, eElementType.SlabOrShell) Implements cElements.SlabOrShellElement
+    Public ReadOnly Property InfillPanelElement As cElementDataInfillPanelX = ElementData.Create(Of cElementDataInfillPanelX)(Me, eGageType.None, eElementType.InfillPanel) Implements cElements.InfillPanelElement
+    Public ReadOnly Property SeismicIsolatorElement As cElementDataSeismicIsolatorX = ElementData.Create(Of cElementDataSeismicIsolatorX)(Me, eGageType.None, eElementType.SeismicIsolator) Implements cElements.SeismicIsolatorElement
+    Public ReadOnly Property BucklingRestrainedBraceElement As cElementDataBucklingRestrainedBraceX = ElementData.Create(Of cElementDataBucklingRestrainedBraceX)(Me, eGageType.None, eElementType.BucklingRestrainedBrace) Implements cElements.BucklingRestrainedBraceElement
+    Public ReadOnly Property FluidDamperElement As cElementDataFluidDamperX = ElementData.Create(Of cElementDataFluidDamperX)(Me, eGageType.None, eElementType.FluidDamper) Implements cElements.FluidDamperElement
+    Public ReadOnly Property SupportSpringElement As cElementDataSupportSpringX = ElementData.Create(Of cElementDataSupportSpringX)(Me, eGageType.None, eElementType.SupportSpring) Implements cElements.SupportSpringElement
+    Public ReadOnly Property DeformationGageBarElement As cDeformationGageDataBarTypeAxialStrainX = ElementData.Create(Of cDeformationGageDataBarTypeAxialStrainX)(Me, eGageType.BarTypeAxialStrain, eElementType.DeformationGage) Implements cElements.DeformationGageBarElement
+    Public ReadOnly Property DeformationGageBeamElement As cDeformationGageDataBeamTypeRotationX = ElementData.Create(Of cDeformationGageDataBeamTypeRotationX)(Me, eGageType.BeamTypeRotation, eElementType.DeformationGage) Implements cElements.DeformationGageBeamElement
+    Public ReadOnly Property DeformationGageWallElement As cDeformationGageDataWallTypeRotationorShearX = ElementData.Create(Of cDeformationGageDataWallTypeRotationorShearX)(Me, eGageType.WallTypeRotationOrShear, eElementType.DeformationGage) Implements cElements.DeformationGageWallElement
 #End Region
 End Class

@@ -63,12 +63,12 @@ Public Class Perform3Dv1Tests
     Public Sub J5_Session()
         Dim api = Start()
         Assert.Equal(0, api.ApplicationStart())
-        api.StructureModel.OpenExistingModel("Tower", "/models/tower")
+        Assert.Equal(0, api.StructureModel.OpenExistingModel("Tower", Path.GetTempPath()))
         Dim count As Integer, names() As String = Nothing, folders() As String = Nothing
         api.GetRecentStructureNames(count, names)
         Assert.Equal("Tower", names(0))
         api.GetRecentStructureFolders(count, folders)
-        Assert.Equal("/models/tower", folders(0))
+        Assert.Equal(Path.GetTempPath(), folders(0))
 
         api.SetAsActiveObject()
         Assert.NotNull(m_Helper.GetObject(ProgID))
@@ -86,6 +86,12 @@ Public Class Perform3Dv1Tests
         Assert.Equal({"Perform3D", "10.0.0"}, {name, version})
         model.GetVersion(version, number)
         Assert.Equal(10.0, number)
+
+        Dim node As Integer
+        model.Nodes.AddNode(0, 0, 0, node)
+        Dim missing = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
+        Assert.Equal(CInt(eReturnCode.UnspecifiedError), model.OpenExistingModel("NoSuchModel", missing))
+        Assert.Equal(1, model.Nodes.NumberNodes())
     End Sub
 
     <Fact>
@@ -154,19 +160,34 @@ Public Class Perform3Dv1Tests
     <Fact>
     Public Sub J11_ElementsAndTheirPerTypeData()
         Dim model = NewModel()
-        Dim group, first As Integer
+        Dim group, bars, first, bar As Integer
         model.Groups.AddNewElementGroup("Columns", 0, eElementType.Column, eNLGeomType.Pdelta, group)
+        model.Groups.AddNewElementGroup("Bars", 0, eElementType.SimpleBar, eNLGeomType.None, bars)
         Dim elements = model.Elements
         Assert.Equal(0, elements.AddElement(2, eElementType.Column, group, 1, {1, 2}, first))
+        elements.AddElement(1, eElementType.SimpleBar, bars, 0, {3, 4}, bar)
         Dim count As Integer, numbers() As Integer = Nothing
         elements.GetElementNumbers(count, numbers)
-        Assert.Equal({first, first + 1}, numbers)
+        Assert.Equal({first, first + 1, bar}, numbers)
         elements.CurrentElementNumber = first + 1
-        Assert.Equal(first + 1, elements.CurrentElementNumber)
+        elements.ComponentGroupType = eElementComponentGroupType.Compound
+        elements.ComponentType = eElementCompoundComponentType.FrameMemberCompoundComponent
+        elements.PropertySet = 1
+        elements.CurrentElementNumber = bar
+        elements.ComponentGroupType = eElementComponentGroupType.CrossSection
+        elements.ComponentType = eElementCrossSectionComponentType.BarNonstandardSection
+        elements.PropertySet = 2
 
         Dim frame = elements.FrameElement
         Assert.Equal("wElementDataBeamColumnBraceOtherFrameX", frame.GetType().Name)
-        Assert.Equal(0, frame.NumberProperties())
+        Assert.Equal(1, frame.NumberProperties())
+        Dim groups() As String = Nothing, names() As String = Nothing, types() As String = Nothing, properties() As String = Nothing
+        frame.PropertyParameters(count, groups, names, types, properties)
+        Assert.Equal(1, count)
+        Assert.Equal({"Columns", CStr(first + 1), "Compound 2", "1"}, {groups(0), names(0), types(0), properties(0)})
+        elements.SimpleBarElement.PropertyParameters(count, groups, names, types, properties)
+        Assert.Equal(1, count)
+        Assert.Equal({"Bars", CStr(bar), "CrossSection 1", "2"}, {groups(0), names(0), types(0), properties(0)})
     End Sub
 
     <Fact>
@@ -202,12 +223,11 @@ Public Class Perform3Dv1Tests
     <Fact>
     Public Sub J14_AnalysisResults()
         Dim results = NewModel().Results
-        Assert.Equal(0, results.InitializeAnalysisSeriesSelectionForOutput())
-        Assert.Equal(0, results.SelectAnalysisSeriesAnalysisCaseForOutput(1, 1))
-        Assert.Equal(0, results.InitializeResultReading())
-        Dim rows, columns As Integer, values() As String = Nothing
-        Assert.Equal(0, results.Read01NodalDisplacements(rows, columns, values))
-        Assert.Equal(0, rows)
+        Assert.Equal(CInt(eReturnCode.UnspecifiedError), results.SelectAnalysisSeriesAnalysisCaseForOutput(99, 99))
+        Dim rows = -7, columns = -7, values() As String = Nothing
+        Assert.Equal(CInt(eReturnCode.UnspecifiedError), results.Read01NodalDisplacements(rows, columns, values))
+        Assert.Equal({0, 0}, {rows, columns})
+        Assert.Empty(values)
     End Sub
 
     <Fact>
