@@ -156,6 +156,7 @@ internal class cRegister
 
         assemblyDirectory = Path.Combine(AppContext.BaseDirectory, assemblyDirectory).ToString();
         typelibExport = Path.Combine(AppContext.BaseDirectory, typelibExport).ToString();
+        runtimeDirectory = Path.Combine(AppContext.BaseDirectory, runtimeDirectory).ToString();
 
         try
         {
@@ -169,8 +170,8 @@ internal class cRegister
 
             // Configure the process start info
             ProcessStartInfo startInfo = process.StartInfo;
-            // The tool path stays relative, so it is resolved against the working directory rather
-            // than the base directory.
+            // The tool path is absolute, so it is resolved against the base directory rather
+            // than the working directory.
             startInfo.FileName = runtimeDirectory;
             startInfo.Arguments = args;
             startInfo.WindowStyle = ProcessWindowStyle.Hidden;      

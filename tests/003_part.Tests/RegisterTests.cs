@@ -9,20 +9,22 @@ public class RegisterTests
     const string Classes = "LocalMachine/software/classes/";
 
     // Lays out the tool (with or without Perform3D.exe beside it) and the tool stand-ins, runs it
-    // under its own Mono registry store and returns its output and the store's folder.
+    // from another folder under its own Mono registry store and returns its output and the store's
+    // folder.
     static (string output, string registry, string exe) Run(bool withExe)
     {
         string root = Path.Combine(Path.GetTempPath(), "reg" + Guid.NewGuid().ToString("N"));
         string here = AppDomain.CurrentDomain.BaseDirectory;
         string tool = Path.Combine(root, "tool"), work = Path.Combine(root, "work"), registry = Path.Combine(root, "registry");
         Directory.CreateDirectory(tool);
-        Directory.CreateDirectory(Path.Combine(work, "NativeAPI", "x86"));
-        Directory.CreateDirectory(Path.Combine(work, "NativeAPI", "x64"));
+        Directory.CreateDirectory(work);
+        Directory.CreateDirectory(Path.Combine(tool, "NativeAPI", "x86"));
+        Directory.CreateDirectory(Path.Combine(tool, "NativeAPI", "x64"));
         File.Copy(Path.Combine(here, "RegisterPerform3D.exe"), Path.Combine(tool, "RegisterPerform3D.exe"));
         if (withExe) File.Copy(Path.Combine(here, "Perform3D.exe"), Path.Combine(tool, "Perform3D.exe"));
         string stand = Path.Combine(here, "WindowsTool.exe");
-        File.Copy(stand, Path.Combine(work, "NativeAPI", "x86", "dscom32.exe"));
-        File.Copy(stand, Path.Combine(work, "NativeAPI", "x64", "dscom.exe"));
+        File.Copy(stand, Path.Combine(tool, "NativeAPI", "x86", "dscom32.exe"));
+        File.Copy(stand, Path.Combine(tool, "NativeAPI", "x64", "dscom.exe"));
         File.Copy(stand, Path.Combine(work, "regsvr32.exe"));
 
         var start = new ProcessStartInfo(Path.Combine(tool, "RegisterPerform3D.exe"))
