@@ -32,7 +32,7 @@ public class GraphicsTests
 
     static bool IsInk(Color c) => c.R < 200 || c.G < 200 || c.B < 200;
 
-    [Fact] // 002-J1
+    [Fact]
     public void LabelsAreQueuedInScreenUnitsAndCleared()
     {
         var view = PlanView();
@@ -48,7 +48,7 @@ public class GraphicsTests
         Assert.Equal(0, view.DXNumberTempTexts + view.DXNumberLegendTexts);
     }
 
-    [Fact] // 002-J2
+    [Fact]
     public void TemporaryGeometryIsKeptInTheViewLists()
     {
         var view = PlanView();
@@ -66,7 +66,7 @@ public class GraphicsTests
         Assert.Equal(2, view.DXTempPatternLines[1].Pattern);
     }
 
-    [Fact] // 002-J3: outside ZenleLixPlant the low byte is red; TFactor sets or keeps alpha.
+    [Fact] // Outside ZenleLixPlant the low byte is red; TFactor sets or keeps alpha.
     public void IntegerColoursConvertWithRedInTheLowByte()
     {
         Assert.Equal(new Color4(1, 0, 0, 1), View.ConveryIntegerColor2SharpColor(0x000000FF));
@@ -75,7 +75,7 @@ public class GraphicsTests
         Assert.Equal(1f, View.ConveryIntegerColor2SharpColor(0x40FF0000, -1).Blue);
     }
 
-    [Theory] // 002-J4
+    [Theory]
     [InlineData(0)]
     [InlineData(1)]
     [InlineData(2)]
@@ -108,7 +108,7 @@ public class GraphicsTests
         }
     }
 
-    [Theory] // 002-J5: the shared exponent is a multiple of 3 and the decimals shrink with it.
+    [Theory] // The shared exponent is a multiple of 3 and the decimals shrink with it.
     [InlineData(12500, -3, 3, "0.0")]
     [InlineData(999.7, 0, 3, "0.00")]
     [InlineData(0.05, 0, -3, "0.")]
@@ -126,7 +126,7 @@ public class GraphicsTests
         Assert.Equal(2, view.ALog10(ref hundred), 9);
     }
 
-    [Fact] // 002-J6
+    [Fact]
     public void GdiDrawingOnABitmapCentresPointMarkers()
     {
         var view = PlanView();

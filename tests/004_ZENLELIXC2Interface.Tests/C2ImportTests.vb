@@ -1,5 +1,5 @@
-' Tests of part 004: the CII import jobs 004-J1..J6 run as the host runs them (New cC2Model,
-' VersionDetermined, ParseC2Model), then the rules those jobs rest on. The example's sample.cii
+' Tests of part 004: the CII import run as the host runs it (New cC2Model,
+' VersionDetermined, ParseC2Model), then the rules it rests on. The example's sample.cii
 ' (examples/004_ZENLELIXC2Interface) holds five elements in two chains (10-20-30-40 and
 ' 30-50-60), a bend, a restraint, the UNITS block and a COORDS block that puts node 10 at
 ' (100, 200, 300); the other cases are edits of it.
@@ -61,7 +61,7 @@ Public Class C2ImportTests
 #Region "Jobs"
 
     <Fact>
-    Public Sub J1_ParsesEveryHeaderBlock()
+    Public Sub ParsesEveryHeaderBlock()
         Dim Model As cC2Model = Nothing
         Assert.True(Import(SampleText, Model))
 
@@ -81,7 +81,7 @@ Public Class C2ImportTests
     End Sub
 
     <Fact>
-    Public Sub J2_VersionIsReadFromTheVersionLine()
+    Public Sub VersionIsReadFromTheVersionLine()
         Dim Model As cC2Model = Nothing
         Assert.True(Import(SampleText, Model))
 
@@ -92,7 +92,7 @@ Public Class C2ImportTests
     End Sub
 
     <Fact>
-    Public Sub J3_NodeCoordinatesAreAnchoredOnTheCoordsBlock()
+    Public Sub NodeCoordinatesAreAnchoredOnTheCoordsBlock()
         Dim Model As cC2Model = Nothing
         Assert.True(Import(SampleText, Model))
 
@@ -109,7 +109,7 @@ Public Class C2ImportTests
     End Sub
 
     <Fact>
-    Public Sub J4_KeepsTheLogsAndWritesTheFourReports()
+    Public Sub KeepsTheLogsAndWritesTheFourReports()
         Dim Reports As String() = {"c2 import 1 - initial list.log", "c2 import 2 - after removing duplicate nodes.log",
                                    "c2 import 3 - after ordering node groups.log", "c2 import 4 - after calculation of final coordinates.log"}
         Dim ReportPaths As String() = Reports.Select(Function(r) Path.Combine(Path.GetTempPath(), r)).ToArray()
@@ -139,7 +139,7 @@ Public Class C2ImportTests
     End Sub
 
     <Fact>
-    Public Sub J5_WritesTheFileContentsPage()
+    Public Sub WritesTheFileContentsPage()
         Dim Model As cC2Model = Nothing
         Assert.True(Import(SampleText, Model))
         Model.ImportOptions.CIIFileToImport = Path.Combine(Path.GetTempPath(), "sample.cii")
@@ -159,7 +159,7 @@ Public Class C2ImportTests
     End Sub
 
     <Fact>
-    Public Sub J6_ElementInfoText()
+    Public Sub ElementInfoText()
         Dim Model As cC2Model = Nothing
         Assert.True(Import(SampleText, Model))
 

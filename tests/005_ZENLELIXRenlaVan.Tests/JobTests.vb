@@ -5,13 +5,13 @@ Imports Xunit
 Imports ZENLELIX.ZenvoTia
 
 ''' <summary>
-''' One test for each job 005-J1..J10, run through the example's beam table.
+''' One test for each job of the part, run through the example's beam table.
 ''' </summary>
 Public Class JobTests
     Inherits Host
 
     <Fact>
-    Public Sub J1_DefineTableAndValidateNames()
+    Public Sub DefineTableAndValidateNames()
         Assert.Equal({"Beam", "Span Length", "Point Load"}, Table.Fields.Select(Function(f) f.Name))
         Assert.Equal({1, 2, 3}, Table.Fields.Select(Function(f) f.FieldNumber))
         Assert.True(Table.IsTableImportable)
@@ -31,7 +31,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J2_ExportText()
+    Public Sub ExportText()
         MaxCharacters = 25
         Model.Beams.Add(New Beam("B""3", 300.25, 20))
         Dim text As New StringWriter
@@ -48,7 +48,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J3_ExportExcel()
+    Public Sub ExportExcelWorkbook()
         ' three rows in batches of two: a full batch, then a part batch that the host writes
         Model.Beams.Add(New Beam("B3", 300.25, 20))
         Table.ExcelMaxExportedRowsAtATime = 2
@@ -66,7 +66,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J4_ExportXMLInExportUnits()
+    Public Sub ExportXMLInExportUnits()
         cTableBase.ExportUnits.Length = cUnits.eLength.ft
         Model.Beams(0).Name = "B&1"
         Dim xml As New StringWriter
@@ -83,7 +83,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J5_ExportInterface()
+    Public Sub ExportInterfaceTable()
         dbDataTable = New cDBDataTable
         dbDataTable.SetTableName(Table.TableName, False)
         Table.FillTable(exportInterface)
@@ -96,7 +96,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J6_ImportRecords()
+    Public Sub ImportRecords()
         Dim log = Import({"Beam", "Span Length", "Point Load"}, {"B7", "10", "1"}, {"B5", "20", "2"}, {"B7", "30", "3"})
         Assert.Equal({"B7 10 1", "B5 20 2", "B7-1 30 3"}, Model.Beams.Select(Function(b) b.Name & " " & b.Span & " " & b.Load))
         Assert.Equal({"B5", "B7", "B7-1"}, Table.nameArray.Skip(1).Take(3))
@@ -106,7 +106,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J7_ImportLogMessageTypes()
+    Public Sub ImportLogMessageTypes()
         Table.DBImportRecord = 4
         Assert.False(Table.DBWarningMsg("First warning.", False, False, True))
         Assert.Equal(dbLastImportMessage_Warning, cTableBase.DBLastImportErrorType)
@@ -127,7 +127,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J8_GenerateAPISource()
+    Public Sub GenerateAPISource()
         Dim lines = Table.WriteGetProperty()
         Assert.Contains("''' <param name=""SpanLength"">Length of the span</param>", lines)
         Assert.Contains("    Public Function PropertyParameters(ByRef Beam() As String, ByRef SpanLength() As Double, ByRef PointLoad() As Double) as short", lines)
@@ -136,7 +136,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J9_ExportUnitsDialog()
+    Public Sub ExportUnitsDialog()
         xApplication.ObjectModel.DatabaseUnits.Force = cUnits.eForce.kN
         Using answerer As New DialogAnswerer(
             Sub(dialog)
@@ -160,7 +160,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J9_ItemsExistHook()
+    Public Sub ItemsExistHook()
         CallBackDefinitions.SetItemsExistForTableDefinition =
             Function(ByRef itemTypeExists As S_ItemTypeExists, ByRef analysisCaseTypeExists() As Boolean,
                      ByRef designItemExists As S_DesignItemExists, ByRef detailedDesignItemExists As S_DesignItemExists) As Boolean
@@ -174,7 +174,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J10_Helpers()
+    Public Sub Helpers()
         Assert.Equal("DarkBlue", Table.GetColorName(8388608))
         Assert.Equal("12345", Table.GetColorName(12345))
         Assert.Equal(8388608, Table.GetColorNumber("Dark Blue"))

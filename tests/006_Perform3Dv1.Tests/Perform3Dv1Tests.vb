@@ -2,7 +2,7 @@ Imports System.IO
 Imports Xunit
 
 ''' <summary>
-''' Jobs 006-J1..J14: from the helper through wOAPI and the wrappers to the stand-in program, which
+''' The jobs of the part, from the helper through wOAPI and the wrappers to the stand-in program, which
 ''' each test starts in this process (one class, so the tests run one after another).
 ''' </summary>
 Public Class Perform3Dv1Tests
@@ -23,14 +23,14 @@ Public Class Perform3Dv1Tests
     End Function
 
     <Fact>
-    Public Sub J1_HelperByProgIDAttachesToTheProgram()
+    Public Sub HelperByProgIDAttachesToTheProgram()
         Dim helper = DirectCast(CreateObject("Perform3Dv1.Helper"), cHelper)
         Start()
         Assert.NotNull(helper.GetObjectProcess(ProgID, m_Pid))
     End Sub
 
     <Fact>
-    Public Sub J2_GetObjectProcessAndGetObjectReachTheRunningProgram()
+    Public Sub GetObjectProcessAndGetObjectReachTheRunningProgram()
         Dim api = Start()
         Assert.Null(m_Helper.GetObjectProcess(ProgID, m_Pid + 1))
         api.StructureModel.StartNewModel("Attached", "")
@@ -39,7 +39,7 @@ Public Class Perform3Dv1Tests
     End Sub
 
     <Fact>
-    Public Sub J3_MissingOrTooOldProgramFileGivesNothing()
+    Public Sub MissingOrTooOldProgramFileGivesNothing()
         Dim missing = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".exe")
         Dim tooOld = GetType(Helper).Assembly.Location ' product version 1.0.0, below 10.0.0
         Assert.Null(m_Helper.CreateObject(missing))
@@ -53,14 +53,14 @@ Public Class Perform3Dv1Tests
     End Sub
 
     <Fact>
-    Public Sub J4_VersionNumbers()
+    Public Sub VersionNumbers()
         Dim file = FileVersionInfo.GetVersionInfo(GetType(Helper).Assembly.Location)
         Assert.Equal(file.FileMajorPart + file.FileMinorPart / 1000, m_Helper.GetOAPIVersionNumber())
         Assert.Equal(1.0, Start().GetOAPIVersionNumber())
     End Sub
 
     <Fact>
-    Public Sub J5_Session()
+    Public Sub Session()
         Dim api = Start()
         Assert.Equal(0, api.ApplicationStart())
         Assert.Equal(0, api.StructureModel.OpenExistingModel("Tower", Path.GetTempPath()))
@@ -79,7 +79,7 @@ Public Class Perform3Dv1Tests
     End Sub
 
     <Fact>
-    Public Sub J6_Model()
+    Public Sub Model()
         Dim model = NewModel()
         Dim name As String = Nothing, version As String = Nothing, level As String = Nothing, number As Double
         Assert.Equal(0, model.GetProgramInfo(name, version, level))
@@ -95,7 +95,7 @@ Public Class Perform3Dv1Tests
     End Sub
 
     <Fact>
-    Public Sub J7_NodesAreAddedAndReadBack()
+    Public Sub NodesAreAddedAndReadBack()
         Dim nodes = NewModel().Nodes
         Dim first, second As Integer
         nodes.AddNode(0, 0, 0, first)
@@ -118,7 +118,7 @@ Public Class Perform3Dv1Tests
     End Sub
 
     <Fact>
-    Public Sub J8_Constraints()
+    Public Sub Constraints()
         Dim model = NewModel()
         Dim node, index As Integer
         model.Nodes.AddNode(0, 0, 3, node)
@@ -131,7 +131,7 @@ Public Class Perform3Dv1Tests
     End Sub
 
     <Fact>
-    Public Sub J9_Masses()
+    Public Sub Masses()
         Dim model = NewModel()
         Dim node, index As Integer
         model.Nodes.AddNode(0, 0, 3, node)
@@ -144,7 +144,7 @@ Public Class Perform3Dv1Tests
     End Sub
 
     <Fact>
-    Public Sub J10_Groups()
+    Public Sub Groups()
         Dim groups = NewModel().Groups
         Dim index As Integer, numbers() As Integer = Nothing
         groups.AddNewElementGroup("Beams", 0.001, eElementType.Beam, eNLGeomType.None, index)
@@ -158,7 +158,7 @@ Public Class Perform3Dv1Tests
     End Sub
 
     <Fact>
-    Public Sub J11_ElementsAndTheirPerTypeData()
+    Public Sub ElementsAndTheirPerTypeData()
         Dim model = NewModel()
         Dim group, bars, first, bar As Integer
         model.Groups.AddNewElementGroup("Columns", 0, eElementType.Column, eNLGeomType.Pdelta, group)
@@ -191,7 +191,7 @@ Public Class Perform3Dv1Tests
     End Sub
 
     <Fact>
-    Public Sub J12_MaterialsCrossSectionsAndStrengthSections()
+    Public Sub MaterialsCrossSectionsAndStrengthSections()
         Dim model = NewModel()
         Dim index, count As Integer, names() As String = Nothing
         model.Materials.AddElasticMaterialForShellorSlab("Slab", eForceUnit.kN, eLengthUnit.m, eElasticMaterialType.Isotropic, 30000000.0, 0.2, 0, 0, 0, 0, index)
@@ -206,7 +206,7 @@ Public Class Perform3Dv1Tests
     End Sub
 
     <Fact>
-    Public Sub J13_InelasticElasticAndCompoundComponents()
+    Public Sub InelasticElasticAndCompoundComponents()
         Dim model = NewModel()
         Dim index, count As Integer, names() As String = Nothing
         model.InelasticComponents.AddNewConcreteStrut("Strut", eForceUnit.kN, eLengthUnit.m, "C30", 0.04, index)
@@ -221,7 +221,7 @@ Public Class Perform3Dv1Tests
     End Sub
 
     <Fact>
-    Public Sub J14_AnalysisResults()
+    Public Sub AnalysisResults()
         Dim results = NewModel().Results
         Assert.Equal(CInt(eReturnCode.UnspecifiedError), results.SelectAnalysisSeriesAnalysisCaseForOutput(99, 99))
         Dim rows = -7, columns = -7, values() As String = Nothing
