@@ -138,7 +138,7 @@ Public MustInherit Class cTableBase
 
     Public ExcelMaxExportedRowsAtATime As Integer
 
-#Region " Exponentiation Definitions "
+#Region " Class Definitions "
 
     Private Function ICloneable_Clone() As Object Implements ICloneable.Clone
         Return Clone()
@@ -853,7 +853,7 @@ Public MustInherit Class cTableBase
         Dim XX As Integer
         Dim row As Integer
         Dim k As Integer
-        Dim blink As Integer
+        Dim maxLineLength As Integer
         Dim TmpTXT As String
         Dim TmpChar As String
         Dim RecArray(,) As Object
@@ -957,14 +957,14 @@ Public MustInherit Class cTableBase
                                 TmpChar = space(3) & FieldName & "=" & TmpChar
                             End If
 
-                            ' The callback fills blink with the maximum line length for the text
-                            ' file.
-                            Call CallBackDefinitions.GetTextFileMaxCharacters.Invoke(blink)
+                            ' The callback fills maxLineLength with the longest line allowed in the
+                            ' text file.
+                            Call CallBackDefinitions.GetTextFileMaxCharacters.Invoke(maxLineLength)
 
                             ' The line breaks before an item would push it past the limit. The
                             ' last exported item is always appended, even if that makes the line
                             ' too long. Continuation lines start with 5 spaces.
-                            If Len(TmpTXT & TmpChar) > blink And XX < lastExportedAttribue Then
+                            If Len(TmpTXT & TmpChar) > maxLineLength And XX < lastExportedAttribue Then
                                 Call DBPrint(TmpTXT & " _")
                                 TmpTXT = Space(5)
                                 TextExportDataWritten = True
@@ -1251,7 +1251,7 @@ Public MustInherit Class cTableBase
             ' i..j, so the search still shrinks every pass.
             F = ((i + j) / 2)
             Tmparray = Trim(UCASEX(Sortarray(F), True))
-            Result = StrComp3(Tmplabelrr, Tmparray, 0)
+            Result = StrComp3(Tmplabelrr, Tmparray, CompareMethod.Binary)
             If Result < 0 Then
                 j = F - 1
             ElseIf Result > 0 Then
@@ -2153,7 +2153,7 @@ Public MustInherit Class cTableBase
             F = ((i + j) / 2)
             'convert to upper case and delete leading and trailling blanks (trim)
             tmpA = Trim(UCASEX(Sortarray(1, F), True))
-            Result = StrComp2(labelr, tmpA, 1)
+            Result = StrComp2(labelr, tmpA, CompareMethod.Text)
             If Result < 0 Then
                 j = F - 1
             ElseIf Result > 0 Then
