@@ -28,8 +28,7 @@ Public Class cDBDataTable
             Throw New cException(cException.eType.Code, "Table not found:" & Space(2) & tableName)
         End If
         m_TableKey = tableKey
-        Dim tableClass = TryCast(cObjectFactory.NewObjectAny(DBFullTableList.Item(tableKey).TableClassFullName), cTableBase)
-        m_Fields = tableClass.Fields
+        m_Fields = TryCast(cObjectFactory.NewObjectAny(DBFullTableList.Item(tableKey).TableClassFullName), cTableBase).Fields
         If DataTable Is Nothing Then
             DataTable = New DataTable(tableName)
         Else

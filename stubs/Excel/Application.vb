@@ -35,7 +35,7 @@ Public Class Workbook
                 writer.WriteStartElement("Worksheet", ns)
                 writer.WriteAttributeString("Name", ns, sheet.Name)
                 writer.WriteStartElement("Table", ns)
-                For Each row In sheet.Cells_
+                For Each row In sheet.m_Cells
                     writer.WriteStartElement("Row", ns)
                     writer.WriteAttributeString("Index", ns, CStr(row.Key))
                     For Each cell In row.Value
@@ -76,7 +76,7 @@ Public Class Sheets
 
     ''' <summary>A new empty sheet at the end, named "Sheet" and its position.</summary>
     Public Function Add() As Worksheet
-        Dim sheet As New Worksheet With {.Name = "Sheet" & CStr(Items.Count + 1)}
+        Dim sheet As New Worksheet With {.Name = "Sheet" & (Items.Count + 1)}
         Items.Add(sheet)
         Return sheet
     End Function
@@ -85,7 +85,7 @@ End Class
 Public Class Worksheet
     Public Name As String
     ' row -> column -> value; empty cells are not kept
-    Friend ReadOnly Cells_ As New SortedDictionary(Of Integer, SortedDictionary(Of Integer, Object))
+    Friend ReadOnly m_Cells As New SortedDictionary(Of Integer, SortedDictionary(Of Integer, Object))
 
     Public ReadOnly Property Cells(row As Integer, column As Integer) As Range
         Get
@@ -103,9 +103,9 @@ Public Class Worksheet
 
     Friend Sub SetCell(row As Integer, column As Integer, value As Object)
         Dim cols As SortedDictionary(Of Integer, Object) = Nothing
-        If Not Cells_.TryGetValue(row, cols) Then
+        If Not m_Cells.TryGetValue(row, cols) Then
             cols = New SortedDictionary(Of Integer, Object)
-            Cells_.Add(row, cols)
+            m_Cells.Add(row, cols)
         End If
         If value Is Nothing Then
             cols.Remove(column)
