@@ -44,7 +44,7 @@ internal class cRegister
         assemblyName = exeName;
         // The executable is looked for beside this tool, not in the current working directory, so
         // the tool can be run from any folder.
-        fullPathToExe = Path.Combine(AppContext.BaseDirectory, assemblyName).ToString();
+        fullPathToExe = Path.Combine(AppContext.BaseDirectory, assemblyName);
 
         Console.Write("  at {0} ", fullPathToExe);
 
@@ -117,23 +117,23 @@ internal class cRegister
         string tlbName = Path.ChangeExtension(assemblyName, "tlb");
         // Paths stay relative here so the event log message shows the short form, and are made
         // absolute below.
-        string assemblyDirectory = "NativeAPI\\";
+        string assemblyPath = "NativeAPI\\";
         string typelibExport = "NativeAPI\\";
-        string runtimeDirectory = "NativeAPI\\";
+        string toolPath = "NativeAPI\\";
 
         if (is32bit)
         {
-            assemblyDirectory = assemblyDirectory + "x86\\" + assemblyName;
+            assemblyPath = assemblyPath + "x86\\" + assemblyName;
             typelibExport = typelibExport + "x86\\" + tlbName;
             // The 32-bit libraries are exported with dscom32.exe and the 64-bit ones with
             // dscom.exe, each kept in its own folder.
-            runtimeDirectory = runtimeDirectory + "x86\\" + "dscom32.exe";
+            toolPath = toolPath + "x86\\" + "dscom32.exe";
         }
         else
         {
-            assemblyDirectory = assemblyDirectory + "x64\\" + assemblyName;
+            assemblyPath = assemblyPath + "x64\\" + assemblyName;
             typelibExport = typelibExport + "x64\\" + tlbName;
-            runtimeDirectory = runtimeDirectory + "x64\\" + "dscom.exe";
+            toolPath = toolPath + "x64\\" + "dscom.exe";
         }
 
         // Set up the event tracker
@@ -141,7 +141,7 @@ internal class cRegister
         {
             string originator = "RegisterPerform3D";
             string appLog = "Application";
-            string tellall = "Registering " + assemblyDirectory + " with " + runtimeDirectory;
+            string tellall = "Registering " + assemblyPath + " with " + toolPath;
             // Creating an event source needs administrator rights; any logging failure is ignored
             // so registration still goes ahead.
             if (!EventLog.SourceExists(originator))
@@ -154,16 +154,16 @@ internal class cRegister
         {
         }
 
-        assemblyDirectory = Path.Combine(AppContext.BaseDirectory, assemblyDirectory).ToString();
-        typelibExport = Path.Combine(AppContext.BaseDirectory, typelibExport).ToString();
-        runtimeDirectory = Path.Combine(AppContext.BaseDirectory, runtimeDirectory).ToString();
+        assemblyPath = Path.Combine(AppContext.BaseDirectory, assemblyPath);
+        typelibExport = Path.Combine(AppContext.BaseDirectory, typelibExport);
+        toolPath = Path.Combine(AppContext.BaseDirectory, toolPath);
 
         try
         {
             string args = " --silent";
 
             // Set up the string to call the DSCOM tool
-            args = "tlbexport " + "\"" + assemblyDirectory + "\"" + " --out " + "\"" + typelibExport + "\"" + args;
+            args = "tlbexport " + "\"" + assemblyPath + "\"" + " --out " + "\"" + typelibExport + "\"" + args;
 
             // Execute the external process with the specified arguments and wait for it to finish
             Process process = new Process();
@@ -172,7 +172,7 @@ internal class cRegister
             ProcessStartInfo startInfo = process.StartInfo;
             // The tool path is absolute, so it is resolved against the base directory rather
             // than the working directory.
-            startInfo.FileName = runtimeDirectory;
+            startInfo.FileName = toolPath;
             startInfo.Arguments = args;
             startInfo.WindowStyle = ProcessWindowStyle.Hidden;      
 
@@ -193,15 +193,14 @@ internal class cRegister
                 }
             }
 
-            args = "";
-            args = "tlbregister " + "\"" + typelibExport + "\"" + args;
+            args = "tlbregister " + "\"" + typelibExport + "\"";
 
             // Execute the external process with the specified arguments and wait for it to finish
             process = new Process();
 
             // Configure the process start info
             startInfo = process.StartInfo;
-            startInfo.FileName = runtimeDirectory;
+            startInfo.FileName = toolPath;
             startInfo.Arguments = args;
             startInfo.WindowStyle = ProcessWindowStyle.Hidden;
 
@@ -224,7 +223,7 @@ internal class cRegister
             var dllName = Path.ChangeExtension(assemblyName, "comhost.dll");
             // For example, NativeAPI\x64\Perform3Dv1.dll becomes
             // NativeAPI\x64\Perform3Dv1.comhost.dll.
-            var comhostPath = Path.ChangeExtension(assemblyDirectory, "comhost.dll");
+            var comhostPath = Path.ChangeExtension(assemblyPath, "comhost.dll");
 
             // With /s, regsvr32 shows no dialog boxes, so the exit code is the only sign of
             // whether it failed.
