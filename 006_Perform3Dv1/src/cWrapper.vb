@@ -52,15 +52,11 @@ Friend Class cWrapper(Of T As Class)
     Private Function CheckVersion(versionImplementedPerform3D As Double, doThrow As Boolean) As Boolean
 
 
-        Dim returnedVersion As Double = 0
-        Dim programName As String = String.Empty
-
-        programName = "Perform3Dv1"
-        returnedVersion = versionImplementedPerform3D
+        Dim programName As String = "Perform3Dv1"
 
         ' Returns False (code may run) when the program's version is at least the required one.
         ' For example, a program at 1.002 with 1.001 required gives False.
-        If Me.OAPIVersionNumberGUI < returnedVersion Then
+        If Me.OAPIVersionNumberGUI < versionImplementedPerform3D Then
             If doThrow Then
                 Dim fullMessage = String.Empty
 
@@ -72,7 +68,7 @@ Friend Class cWrapper(Of T As Class)
                     Dim intfce = met.ReflectedType.Name
                     intfce = "c" & intfce.Substring(1) 'The GetMethod was being called in the cCOMWrapper, which is odd.
 
-                    fullMessage = String.Format("Method {4}.{0} is not implemented by the program.{1}  Minimum {5} API version needed by client: {2}{1}  {5} API version implemented by program: {3}", met.Name, vbCrLf, returnedVersion, Me.OAPIVersionNumberGUI, intfce, programName)
+                    fullMessage = String.Format("Method {4}.{0} is not implemented by the program.{1}  Minimum {5} API version needed by client: {2}{1}  {5} API version implemented by program: {3}", met.Name, vbCrLf, versionImplementedPerform3D, Me.OAPIVersionNumberGUI, intfce, programName)
                 Catch ex As Exception
                     ' If the stack walk fails, the exception still throws, only with a shorter
                     ' message.
