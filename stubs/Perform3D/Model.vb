@@ -41,7 +41,7 @@ Public Class Model
         Remember(RecentNames, modelName)
         m_Nodes.Clear() : m_Groups.Clear() : m_Elements.Clear() : m_Constraints.Clear() : m_MassPatterns.Clear() : m_Lists.Clear()
         m_LastNode = 0 : m_LastElement = 0
-        Return 0
+        Return eReturnCode.NoError
     End Function
 
 #Region "cStructureModel"
@@ -75,14 +75,14 @@ Public Class Model
         ProgramName = program.Name
         ProgramVersion = program.Version.ToString(3)
         ProgramLevel = ""
-        Return 0
+        Return eReturnCode.NoError
     End Function
 
     Public Function GetVersion(ByRef Version As String, ByRef VersionNumber As Double) As Integer Implements cStructureModel.GetVersion
         Dim programVersion = GetType(Model).Assembly.GetName().Version
         Version = programVersion.ToString(3)
         VersionNumber = programVersion.Major + programVersion.Minor / 10
-        Return 0
+        Return eReturnCode.NoError
     End Function
 #End Region
 
@@ -98,7 +98,7 @@ Public Class Model
     Public Function GetNodeNumbers(ByRef NumberItems As Integer, ByRef NodeNumbers() As Integer) As Integer Implements cNodes.GetNodeNumbers
         NodeNumbers = m_Nodes.Select(Function(n) n.Number).ToArray()
         NumberItems = NodeNumbers.Length
-        Return 0
+        Return eReturnCode.NoError
     End Function
 
     Public Function GetNodes(ByRef NumberItems As Integer, ByRef NodeNames() As String, ByRef NodeXCoordinates() As Double, ByRef NodeYCoordinates() As Double, ByRef NodeZCoordinates() As Double) As Integer Implements cNodes.GetNodes
@@ -107,14 +107,14 @@ Public Class Model
         NodeXCoordinates = m_Nodes.Select(Function(n) n.X).ToArray()
         NodeYCoordinates = m_Nodes.Select(Function(n) n.Y).ToArray()
         NodeZCoordinates = m_Nodes.Select(Function(n) n.Z).ToArray()
-        Return 0
+        Return eReturnCode.NoError
     End Function
 
     Public Function AddNode(NodeXCoordinate As Double, NodeYCoordinate As Double, NodeZCoordinate As Double, ByRef OutNodeIndex As Integer) As Integer Implements cNodes.AddNode
         m_LastNode += 1
         m_Nodes.Add(New Node With {.Number = m_LastNode, .X = NodeXCoordinate, .Y = NodeYCoordinate, .Z = NodeZCoordinate})
         OutNodeIndex = m_LastNode
-        Return 0
+        Return eReturnCode.NoError
     End Function
 
     Public Function DeleteNode(NodeNumber As Integer) As Integer Implements cNodes.DeleteNode
@@ -143,13 +143,13 @@ Public Class Model
         If m_Constraints.ContainsKey(SetName) Then Return Result(False)
         m_Constraints.Add(SetName, New List(Of Integer))
         OutConstraintIndex = m_Constraints.Count
-        Return 0
+        Return eReturnCode.NoError
     End Function
 
     Public Function AddNodesToConstraint(SetName As String, ByRef NodeNumbers() As Integer) As Integer Implements cConstraints.AddNodesToConstraint
         If Not m_Constraints.ContainsKey(SetName) Then Return Result(False)
         m_Constraints(SetName).AddRange(NodeNumbers)
-        Return 0
+        Return eReturnCode.NoError
     End Function
 
     Public Function DeleteConstraintSet(SetName As String) As Integer Implements cConstraints.DeleteConstraintSet
@@ -166,7 +166,7 @@ Public Class Model
         If m_MassPatterns.Contains(PatternName) Then Return Result(False)
         m_MassPatterns.Add(PatternName)
         OutMassPatternIndex = m_MassPatterns.Count
-        Return 0
+        Return eReturnCode.NoError
     End Function
 
     Public Function DeleteMassPattern(PatternName As String) As Integer Implements cMasses.DeleteMassPattern
@@ -200,7 +200,7 @@ Public Class Model
         If FindGroup(Groupname) IsNot Nothing Then Return Result(False)
         m_Groups.Add(New Group With {.Name = Groupname, .Type = GroupType, .Gage = GageType})
         OutElementGroupIndex = m_Groups.Count
-        Return 0
+        Return eReturnCode.NoError
     End Function
 
     Public Function AddGroupElement(ByRef Nodes() As Integer, ElementGroupName As String, GroupNodes As eElementGroupNodes) As Integer Implements cGroups.AddElement
@@ -248,13 +248,13 @@ Public Class Model
     Public Function GetElementNumbers(ByRef NumberItems As Integer, ByRef ElementNumbers() As Integer) As Integer Implements cElements.GetElementNumbers
         ElementNumbers = m_Elements.Select(Function(e) e.Number).ToArray()
         NumberItems = ElementNumbers.Length
-        Return 0
+        Return eReturnCode.NoError
     End Function
 
     Public Function GetElements(ByRef NumberItems As Integer, ByRef ElementNames() As String) As Integer Implements cElements.GetElements
         ElementNames = m_Elements.Select(Function(e) CStr(e.Number)).ToArray()
         NumberItems = ElementNames.Length
-        Return 0
+        Return eReturnCode.NoError
     End Function
 
     ''' <summary>Adds NumberElementAdd elements to the group with the given index (from 1), each on the
@@ -262,7 +262,7 @@ Public Class Model
     Public Function AddElement(NumberElementAdd As Integer, ElementType As eElementType, ElementGroup As Integer, NodeSequenceIncrement As Integer, ByRef NodeSequence() As Integer, ByRef OutElementIndex As Integer) As Integer Implements cElements.AddElement
         If ElementGroup < 1 OrElse ElementGroup > m_Groups.Count Then Return Result(False)
         OutElementIndex = AddElements(m_Groups(ElementGroup - 1), NumberElementAdd, NodeSequenceIncrement, NodeSequence)
-        Return 0
+        Return eReturnCode.NoError
     End Function
 
     Public Function DeleteElement(ElementNumber As Integer) As Integer Implements cElements.DeleteElement

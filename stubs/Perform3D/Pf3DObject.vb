@@ -12,14 +12,14 @@ Public Class Pf3DObject
     Private ReadOnly m_Model As New Model()
 
     Public Function ApplicationStart() As Integer Implements cOAPI.ApplicationStart
-        Return 0
+        Return eReturnCode.NoError
     End Function
 
     Public Function ApplicationExit() As Integer Implements cOAPI.ApplicationExit
         UnsetAsActiveObject()
         AppDomain.CurrentDomain.SetData(RunningName, Nothing)
         Exited.Set()
-        Return 0
+        Return eReturnCode.NoError
     End Function
 
     Public ReadOnly Property StructureModel As cStructureModel Implements cOAPI.StructureModel
@@ -35,24 +35,24 @@ Public Class Pf3DObject
 
     Public Function SetAsActiveObject() As Integer Implements cOAPI.SetAsActiveObject
         AppDomain.CurrentDomain.SetData(ProgID, Me)
-        Return 0
+        Return eReturnCode.NoError
     End Function
 
     Public Function UnsetAsActiveObject() As Integer Implements cOAPI.UnsetAsActiveObject
         If AppDomain.CurrentDomain.GetData(ProgID) Is Me Then AppDomain.CurrentDomain.SetData(ProgID, Nothing)
-        Return 0
+        Return eReturnCode.NoError
     End Function
 
     Public Function GetRecentStructureFolders(ByRef NumberItems As Integer, ByRef StructureFolders() As String) As Integer Implements cOAPI.GetRecentStructureFolders
         StructureFolders = m_Model.RecentFolders.ToArray()
         NumberItems = StructureFolders.Length
-        Return 0
+        Return eReturnCode.NoError
     End Function
 
     Public Function GetRecentStructureNames(ByRef NumberItems As Integer, ByRef structureNames() As String) As Integer Implements cOAPI.GetRecentStructureNames
         structureNames = m_Model.RecentNames.ToArray()
         NumberItems = structureNames.Length
-        Return 0
+        Return eReturnCode.NoError
     End Function
 
     Public Function GetCurrentInformation() As String Implements cOAPI.GetCurrentInformation
