@@ -35,9 +35,9 @@ public partial class Graphics : ICloneable, IDisposable
             // The growth step is DELTAMEMORY * 100, but never less than a tenth of the current
             // MaxDxTexts. With MaxDxTexts = 5000 and a smaller DELTAMEMORY product, the step
             // becomes 500.
-            var xxx = DELTAMEMORY * 100;
-            if (xxx < MaxDxTexts / 10.0) xxx = (int)Math.Round(MaxDxTexts / 10.0);
-            MaxDxTexts = xxx;
+            var growthStep = DELTAMEMORY * 100;
+            if (growthStep < MaxDxTexts / 10.0) growthStep = (int)Math.Round(MaxDxTexts / 10.0);
+            MaxDxTexts = growthStep;
             // The new length is count + step + 1, so the new index and the step's worth of later
             // additions fit without another copy.
             DXTempTextData = (strTextData[])Utils.CopyArray(DXTempTextData, new strTextData[DXNumberTempTexts + MaxDxTexts + 1]);
@@ -99,9 +99,9 @@ public partial class Graphics : ICloneable, IDisposable
         DXNumberTempTexts++;
         if (Information.UBound(DXTempTextData, 1) < DXNumberTempTexts)
         {
-            var xxx = DELTAMEMORY * 100;
-            if (xxx < MaxDxTexts / 10.0) xxx = (int)Math.Round(MaxDxTexts / 10.0);
-            MaxDxTexts = xxx;
+            var growthStep = DELTAMEMORY * 100;
+            if (growthStep < MaxDxTexts / 10.0) growthStep = (int)Math.Round(MaxDxTexts / 10.0);
+            MaxDxTexts = growthStep;
             DXTempTextData = (strTextData[])Utils.CopyArray(DXTempTextData, new strTextData[DXNumberTempTexts + MaxDxTexts + 1]);
         }
         DXTempTextData[DXNumberTempTexts].a1 = inString;
@@ -135,23 +135,20 @@ public partial class Graphics : ICloneable, IDisposable
         DXNumberLegendTexts++;
         if (Information.UBound(DXLegendTextData, 1) < DXNumberLegendTexts)
         {
-            var xxx = DELTAMEMORY * 100;
-            if (xxx < MaxDxTexts / 10.0) xxx = (int)Math.Round(MaxDxTexts / 10.0);
-            MaxDxTexts = xxx;
+            var growthStep = DELTAMEMORY * 100;
+            if (growthStep < MaxDxTexts / 10.0) growthStep = (int)Math.Round(MaxDxTexts / 10.0);
+            MaxDxTexts = growthStep;
             DXLegendTextData = (strTextData[])Utils.CopyArray(DXLegendTextData, new strTextData[DXNumberLegendTexts + MaxDxTexts + 1]);
         }
         DXLegendTextData[DXNumberLegendTexts].a1 = inString;
         double x1p, y1p, z1p;
-        x1p = x1;
-        y1p = y1;
-        z1p = z1;
         // x and y are used as given. z is pinned just past the near plane, at ScreenNear /
         // ScreenDepth * 2. For example, 0.1 / 1000 * 2 gives 0.0002. The legend therefore ignores
         // the input z1.
-        float ddd = DXSystem.Configuration.ScreenNear / DXSystem.Configuration.ScreenDepth * 2f;
+        float legendDepth = DXSystem.Configuration.ScreenNear / DXSystem.Configuration.ScreenDepth * 2f;
         x1p = x1;
         y1p = y1;
-        z1p = ddd;
+        z1p = legendDepth;
         DXLegendTextData[DXNumberLegendTexts].color = clr;
         DXLegendTextData[DXNumberLegendTexts].asize = 13f;
         DXLegendTextData[DXNumberLegendTexts].x1 = x1p;
@@ -396,30 +393,22 @@ public partial class Graphics : ICloneable, IDisposable
         /// </summary>
         private static byte GetA(int argb)
     {
-        // ReSharper disable once SuggestVarOrType_DeconstructionDeclarations
-        var A = checked((byte)(argb >> 24 & 0xFF));
-        return A;
+        return checked((byte)(argb >> 24 & 0xFF));
     }
 
         private static byte GetR(int argb)
     {
-        // ReSharper disable once SuggestVarOrType_DeconstructionDeclarations
-        var r = checked((byte)(argb >> 16 & 0xFF));
-        return r;
+        return checked((byte)(argb >> 16 & 0xFF));
     }
 
         private static byte GetG(int argb)
     {
-        // ReSharper disable once SuggestVarOrType_DeconstructionDeclarations
-        var g = checked((byte)(argb >> 8 & 0xFF));
-        return g;
+        return checked((byte)(argb >> 8 & 0xFF));
     }
 
         private static byte GetB(int argb)
     {
-        // ReSharper disable once SuggestVarOrType_DeconstructionDeclarations
-        var b = checked((byte)(argb & 0xFF));
-        return b;
+        return checked((byte)(argb & 0xFF));
     }
 
         /// <summary>
@@ -436,11 +425,8 @@ public partial class Graphics : ICloneable, IDisposable
         else
         {
             var A = GetA(InColor);
-            // ReSharper disable once SuggestVarOrType_DeconstructionDeclarations
             var r = GetR(InColor);
-            // ReSharper disable once SuggestVarOrType_DeconstructionDeclarations
             var g = GetG(InColor);
-            // ReSharper disable once SuggestVarOrType_DeconstructionDeclarations
             var b = GetB(InColor);
             // A Tfactor of 0 means opaque. Otherwise, a packed alpha of 0 is replaced by Tfactor.
             // For example, 0x000000FF with Tfactor 255 gives opaque red.
@@ -540,12 +526,12 @@ public partial class Graphics : ICloneable, IDisposable
         if ((Grap == null)) 
         {
             if (DXSystem.UsingPictureBox)
-                Grap = ((Control)DXSystem.MainPicture).CreateGraphics();
+                Grap = DXSystem.MainPicture.CreateGraphics();
             else
-                Grap =((Control)DXSystem.MainForm).CreateGraphics();
-            var gString = Grap;
-            SetGraphicsAttributesForFasterDrawing(ref gString);
-            Grap = gString;
+                Grap = DXSystem.MainForm.CreateGraphics();
+            var g = Grap;
+            SetGraphicsAttributesForFasterDrawing(ref g);
+            Grap = g;
         }
         return true;
     }
@@ -640,16 +626,16 @@ public partial class Graphics : ICloneable, IDisposable
             CreateGraphics();
             if (UseGDIPlusFonts)
             {
-                var localRenderingForText_GDI3 = Grap;
-                RenderingForText_GDI(ref localRenderingForText_GDI3, 0f, 0f, 1.0f);
-                Grap = localRenderingForText_GDI3;
+                var g = Grap;
+                RenderingForText_GDI(ref g, 0f, 0f, 1.0f);
+                Grap = g;
             }
             var loopTo3 = DXNumberGDITexts;
             for (var i = 1; i <= loopTo3; i++)
             {
-                var ggColor = DXGDITextData[i].color;
+                var packedColor = DXGDITextData[i].color;
                 var Tfactor = 255;
-                var pColor = ConvertIntegerToColor(ggColor, ref Tfactor);
+                var pColor = ConvertIntegerToColor(packedColor, ref Tfactor);
                 var s = DXGDITextData[i].a1;
                 var siz = DXGDITextData[i].asize;
                 var rot = DXGDITextData[i].rot;
@@ -669,7 +655,7 @@ public partial class Graphics : ICloneable, IDisposable
                 f_format.Alignment = global::System.Drawing.StringAlignment.Center;
                 // Each label's translate and rotate are undone and the transform is then reset.
                 // This stops offsets from adding up across labels.
-                var OriginalScale = Grap.Transform;
+                var originalTransform = Grap.Transform;
                 Grap.TranslateTransform((float)x1s, (float)y1s);
                 Grap.RotateTransform(rot);
                 try
@@ -684,7 +670,7 @@ public partial class Graphics : ICloneable, IDisposable
 
                 Grap.RotateTransform(-rot);
                 Grap.TranslateTransform(global::System.Convert.ToSingle(-1.0 * x1s), global::System.Convert.ToSingle(-1 * y1s));
-                Grap.Transform = OriginalScale;
+                Grap.Transform = originalTransform;
                 Grap.ResetTransform();
             }
 
@@ -749,10 +735,10 @@ public partial class Graphics : ICloneable, IDisposable
             var halign = DXTextData[n].hAlign;
             var valign = DXTextData[n].vAlign;
 
-            double x0 = 0, y0 = 0, x_original = 0, angle = 0;
+            double x0 = 0, y0 = 0, depth = 0, angle = 0;
             // Font size is asize * 16 * 0.7 / scaleFactor, so asize 10 at scale 1 gives 112.
             font = new global::System.Drawing.Font(FontName, (float)(asize * 16f * 0.7 / scaleFactor));
-            DrawTextCalculateInsertPoint(a1, halign, valign, x1, y1, z1, x2, y2, z2, asize, ref x0, ref y0, ref x_original, ref angle);
+            DrawTextCalculateInsertPoint(a1, halign, valign, x1, y1, z1, x2, y2, z2, asize, ref x0, ref y0, ref depth, ref angle);
 
             x0 /= scaleFactor;
             y0 /= scaleFactor;
@@ -803,9 +789,9 @@ public partial class Graphics : ICloneable, IDisposable
             var halign = DXLoadTexts[n].halign;
             var valign = DXLoadTexts[n].valign;
 
-            double x0 = 0, y0 = 0, x_Original = 0, angle = 0;
+            double x0 = 0, y0 = 0, depth = 0, angle = 0;
             font = new global::System.Drawing.Font(FontName, (float)(asize * 16f * 0.7 / scaleFactor));
-            DrawTextCalculateInsertPoint(a1, halign, valign, x1, y1, z1, x2, y2, z2, asize, ref x0, ref y0, ref x_Original, ref angle);
+            DrawTextCalculateInsertPoint(a1, halign, valign, x1, y1, z1, x2, y2, z2, asize, ref x0, ref y0, ref depth, ref angle);
 
             x0 /= scaleFactor;
             y0 /= scaleFactor;

@@ -39,40 +39,37 @@ namespace ZENLELIX.ZenvoTia.DX11.Graphics
       Color4 Clr3,
       bool IsFrame)
         {
-            float num1 = 0.0f;
-            float num2 = 0.0f;
-            float num3 = 0.0f;
-            this.TransformRealToScreen((double)x1, (double)y1, (double)z1, ref num1, ref num2, ref num3);
-            float num4 = 0.0f;
-            float num5 = 0.0f;
-            float num6 = 0.0f;
-            this.TransformRealToScreen((double)x2, (double)y2, (double)z2, ref num4, ref num5, ref num6);
-            float num7 = 0.0f;
-            float num8 = 0.0f;
-            float num9 = 0.0f;
-            this.TransformRealToScreen((double)x3, (double)y3, (double)z3, ref num7, ref num8, ref num9);
+            float xs1 = 0.0f;
+            float ys1 = 0.0f;
+            float zs1 = 0.0f;
+            this.TransformRealToScreen(x1, y1, z1, ref xs1, ref ys1, ref zs1);
+            float xs2 = 0.0f;
+            float ys2 = 0.0f;
+            float zs2 = 0.0f;
+            this.TransformRealToScreen(x2, y2, z2, ref xs2, ref ys2, ref zs2);
+            float xs3 = 0.0f;
+            float ys3 = 0.0f;
+            float zs3 = 0.0f;
+            this.TransformRealToScreen(x3, y3, z3, ref xs3, ref ys3, ref zs3);
             // Screen coordinates are divided by scaleFactor to map the on-screen view onto the
             // printer surface, then offset by the centring origin.
             PointF[] pts = new PointF[3]
             {
-        new PointF(startX1 + num1 / scaleFactor, startY1 + num2 / scaleFactor),
-        new PointF(startX1 + num4 / scaleFactor, startY1 + num5 / scaleFactor),
-        new PointF(startX1 + num7 / scaleFactor, startY1 + num8 / scaleFactor)
+        new PointF(startX1 + xs1 / scaleFactor, startY1 + ys1 / scaleFactor),
+        new PointF(startX1 + xs2 / scaleFactor, startY1 + ys2 / scaleFactor),
+        new PointF(startX1 + xs3 / scaleFactor, startY1 + ys3 / scaleFactor)
             };
             // Early exit returns false so callers can tell the triangle was culled; lighting work
             // below is skipped for it.
-            if ((double)pts[0].X < 0.0 && (double)pts[1].X < 0.0 && (double)pts[2].X < 0.0)
+            if (pts[0].X < 0f && pts[1].X < 0f && pts[2].X < 0f)
                 return false;
-            if ((double)pts[0].Y < 0.0 && (double)pts[1].Y < 0.0 && (double)pts[2].Y < 0.0)
+            if (pts[0].Y < 0f && pts[1].Y < 0f && pts[2].Y < 0f)
                 return false;
             // A triangle is skipped only when all three vertices lie past the same edge of the
             // clip bounds; a triangle straddling an edge is still drawn. The tests read the
             // vertices' page positions.
-            if ((double)pts[0].X > (double)grap.ClipBounds.Width && (double)pts[1].X > (double)grap.ClipBounds.Width && (double)pts[2].X > (double)grap.ClipBounds.Width || (double)pts[0].Y > (double)grap.ClipBounds.Height && (double)pts[1].Y > (double)grap.ClipBounds.Height && (double)pts[2].Y > (double)grap.ClipBounds.Height)
+            if (pts[0].X > grap.ClipBounds.Width && pts[1].X > grap.ClipBounds.Width && pts[2].X > grap.ClipBounds.Width || pts[0].Y > grap.ClipBounds.Height && pts[1].Y > grap.ClipBounds.Height && pts[2].Y > grap.ClipBounds.Height)
                 return false;
-            Vector4 vector4_1 = new Vector4(Clr1.Red, Clr1.Green, Clr1.Blue, Clr1.Alpha);
-            Vector4 vector4_2 = new Vector4(Clr2.Red, Clr2.Green, Clr2.Blue, Clr2.Alpha);
-            Vector4 vector4_3 = new Vector4(Clr3.Red, Clr3.Green, Clr3.Blue, Clr3.Alpha);
             bool IsTransparent = false;
             Vector4 Ambient = default(Vector4);
             Vector4 Diffuse = default(Vector4);
@@ -148,33 +145,29 @@ namespace ZENLELIX.ZenvoTia.DX11.Graphics
       Color4 Clr4,
       bool IsFrame)
         {
-            float num1 = 0.0f;
-            float num2 = 0.0f;
-            float num3 = 0.0f;
-            this.TransformRealToScreen((double)x1, (double)y1, (double)z1, ref num1, ref num2, ref num3);
-            float num4 = 0.0f;
-            float num5 = 0.0f;
-            float num6 = 0.0f;
-            this.TransformRealToScreen((double)x2, (double)y2, (double)z2, ref num4, ref num5, ref num6);
-            float num7 = 0.0f;
-            float num8 = 0.0f;
-            float num9 = 0.0f;
-            this.TransformRealToScreen((double)x3, (double)y3, (double)z3, ref num7, ref num8, ref num9);
-            float num10 = 0.0f;
-            float num11 = 0.0f;
-            float num12 = 0.0f;
-            this.TransformRealToScreen((double)x4, (double)y4, (double)z4, ref num10, ref num11, ref num12);
+            float xs1 = 0.0f;
+            float ys1 = 0.0f;
+            float zs1 = 0.0f;
+            this.TransformRealToScreen(x1, y1, z1, ref xs1, ref ys1, ref zs1);
+            float xs2 = 0.0f;
+            float ys2 = 0.0f;
+            float zs2 = 0.0f;
+            this.TransformRealToScreen(x2, y2, z2, ref xs2, ref ys2, ref zs2);
+            float xs3 = 0.0f;
+            float ys3 = 0.0f;
+            float zs3 = 0.0f;
+            this.TransformRealToScreen(x3, y3, z3, ref xs3, ref ys3, ref zs3);
+            float xs4 = 0.0f;
+            float ys4 = 0.0f;
+            float zs4 = 0.0f;
+            this.TransformRealToScreen(x4, y4, z4, ref xs4, ref ys4, ref zs4);
             PointF[] pts = new PointF[4]
             {
-        new PointF(startX1 + num1 / scaleFactor, startY1 + num2 / scaleFactor),
-        new PointF(startX1 + num4 / scaleFactor, startY1 + num5 / scaleFactor),
-        new PointF(startX1 + num7 / scaleFactor, startY1 + num8 / scaleFactor),
-        new PointF(startX1 + num10 / scaleFactor, startY1 + num11 / scaleFactor)
+        new PointF(startX1 + xs1 / scaleFactor, startY1 + ys1 / scaleFactor),
+        new PointF(startX1 + xs2 / scaleFactor, startY1 + ys2 / scaleFactor),
+        new PointF(startX1 + xs3 / scaleFactor, startY1 + ys3 / scaleFactor),
+        new PointF(startX1 + xs4 / scaleFactor, startY1 + ys4 / scaleFactor)
             };
-            Vector4 vector4_1 = new Vector4(Clr1.Red, Clr1.Green, Clr1.Blue, Clr1.Alpha);
-            Vector4 vector4_2 = new Vector4(Clr2.Red, Clr2.Green, Clr2.Blue, Clr2.Alpha);
-            Vector4 vector4_3 = new Vector4(Clr3.Red, Clr3.Green, Clr3.Blue, Clr3.Alpha);
-            Vector4 vector4_4 = new Vector4(Clr4.Red, Clr4.Green, Clr4.Blue, Clr4.Alpha);
             bool IsTransparent = false;
             Vector4 Ambient = default(Vector4);
             Vector4 Diffuse = default(Vector4);
@@ -230,71 +223,66 @@ namespace ZENLELIX.ZenvoTia.DX11.Graphics
                 {
                     int color = this.DXTextData[index].color;
                     int alpha = 255;
-                    Color color1 = ConvertIntegerToColor(color, ref alpha);
-                    new SharpDX.Color(color1.R, color1.G, color1.B, byte.MaxValue);
+                    Color textColor = ConvertIntegerToColor(color, ref alpha);
                     string a1 = this.DXTextData[index].a1;
-                    float num2 = this.DXTextData[index].asize;
-                    float rot = this.DXTextData[index].rot;
+                    float textSize = this.DXTextData[index].asize;
                     double x1 = this.DXTextData[index].x1;
                     double y1 = this.DXTextData[index].y1;
-                    double z1_1 = this.DXTextData[index].z1;
+                    double z1 = this.DXTextData[index].z1;
                     double x2 = this.DXTextData[index].x2;
                     double y2 = this.DXTextData[index].y2;
-                    double z2_1 = this.DXTextData[index].z2;
-                    double d4 = (double)this.DXTextData[index].angle;
+                    double z2 = this.DXTextData[index].z2;
                     int hAlign = this.DXTextData[index].hAlign;
                     int vAlign = this.DXTextData[index].vAlign;
                     double t;
                     double h;
                     double v;
-                    float num3 = (float)(t = h = v = 0.0);
+                    t = h = v = 0.0;
                     string text = a1;
-                    float newtextSize = this.ModifyTextSizeForETABSandSAFE(num2, ref text);
+                    float newtextSize = this.ModifyTextSizeForETABSandSAFE(textSize, ref text);
                     // Font size scales with the inverse of scaleFactor and PrinterSc. For example
                     // a text size of 1 with scaleFactor 2 and PrinterSc 1 gives 1 * 16 / 2 / 1 = 8
                     // points.
                     float size = (float)((double)newtextSize * 16.0 / (double)scaleFactor / PrinterSc);
                     font = new global::System.Drawing.Font(this.FontName, size);
-                    this.DrawTextCalculateInsertPoint_printing(a1, hAlign, vAlign, x1, y1, z1_1, x2, y2, z2_1, 1f, ref h, ref v, ref depth, ref t, scaleFactor, PrinterSc, startX1, startY1, font, grap);
+                    this.DrawTextCalculateInsertPoint_printing(a1, hAlign, vAlign, x1, y1, z1, x2, y2, z2, 1f, ref h, ref v, ref depth, ref t, scaleFactor, PrinterSc, startX1, startY1, font, grap);
                     // The text angle t is in radians; GDI+ RotateTransform takes degrees, so
                     // 1.5708 radians becomes about 90 degrees.
-                    float num4 = (float)(t * 180.0 / Math.PI);
+                    float angleDegrees = (float)(t * 180.0 / Math.PI);
                     PointF point = new PointF(0.0f, 0.0f);
-                    SolidBrush solidBrush = new SolidBrush(color1);
+                    SolidBrush solidBrush = new SolidBrush(textColor);
                     StringFormat stringFormat = new StringFormat();
-                    global::System.Drawing.Drawing2D.Matrix transform = grap.Transform;
                     grap.TextRenderingHint = global::System.Drawing.Text.TextRenderingHint.AntiAlias;
                     // Label placement works by translating and rotating the whole surface and then
                     // drawing at the origin. The two calls after the draw undo this in reverse
                     // order so the next label starts from the same transform.
                     grap.TranslateTransform((float)h, (float)v);
-                    grap.RotateTransform(num4);
+                    grap.RotateTransform(angleDegrees);
                     // A failing DrawString is swallowed, so one bad label does not stop the rest
                     // of the printout; the transform undo still runs afterwards.
                     try
                     {
-                        grap.DrawString(a1, font, (Brush)solidBrush, point, stringFormat);
+                        grap.DrawString(a1, font, solidBrush, point, stringFormat);
                     }
                     catch (global::System.Exception ex)
                     {
                         ProjectData.SetProjectError(ex);
                         ProjectData.ClearProjectError();
                     }
-                    grap.RotateTransform(-num4);
+                    grap.RotateTransform(-angleDegrees);
                     grap.TranslateTransform(-(float)h, -(float)v);
                 }
                 int loadTexts = this.DXNumberLoadTexts;
                 for (int index = 1; index <= loadTexts; ++index)
                 {
                     string str;
-                    float num2;
-                    float rot;
+                    float textSize;
                     double x1;
                     double y1;
-                    double z1_1;
+                    double z1;
                     double x2;
                     double y2;
-                    double z2_1;
+                    double z2;
                     int halign;
                     int valign;
                     double t;
@@ -303,58 +291,55 @@ namespace ZENLELIX.ZenvoTia.DX11.Graphics
                     int color = this.DXLoadTexts[index].clr;
                     int alpha = 255;
                     Color sdColor = ConvertIntegerToColor(color, ref alpha);
-                    new SharpDX.Color(sdColor.R, sdColor.G, sdColor.B, byte.MaxValue);
                     str = this.DXLoadTexts[index].a1;
-                    num2 = this.DXLoadTexts[index].asize;
-                    rot = this.DXLoadTexts[index].rot;
+                    textSize = this.DXLoadTexts[index].asize;
                     x1 = this.DXLoadTexts[index].x1;
                     y1 = this.DXLoadTexts[index].y1;
-                    z1_1 = this.DXLoadTexts[index].z1;
+                    z1 = this.DXLoadTexts[index].z1;
                     x2 = this.DXLoadTexts[index].x2;
                     y2 = this.DXLoadTexts[index].y2;
-                    z2_1 = this.DXLoadTexts[index].z2;
+                    z2 = this.DXLoadTexts[index].z2;
                     halign = this.DXLoadTexts[index].halign;
                     valign = this.DXLoadTexts[index].valign;
                     y = x = t = 0.0;
                     // Load labels are sized at 70% of the general text rule and are not divided by
                     // PrinterSc. For example a size of 1 with scaleFactor 2 gives 1 * 16 * 0.7 / 2
                     // = 5.6 points.
-                    font = new global::System.Drawing.Font(this.FontName, (float)((double)num2 * 16.0 * 0.7 / (double)scaleFactor));
+                    font = new global::System.Drawing.Font(this.FontName, (float)((double)textSize * 16.0 * 0.7 / (double)scaleFactor));
                     // Load labels use the screen insert-point routine, so the offsets x and y come
                     // back in screen units and are divided by scaleFactor just below.
-                    this.DrawTextCalculateInsertPoint(str, halign, valign, x1, y1, z1_1, x2, y2, z2_1, num2, ref x, ref y, ref loadDepth, ref t);
-                    float x3 = (float)((double)x / (double)scaleFactor);
-                    float y3 = (float)((double)y / (double)scaleFactor);
-                    float num3 = (float)(t * 180.0 / Math.PI);
+                    this.DrawTextCalculateInsertPoint(str, halign, valign, x1, y1, z1, x2, y2, z2, textSize, ref x, ref y, ref loadDepth, ref t);
+                    float offsetX = (float)(x / (double)scaleFactor);
+                    float offsetY = (float)(y / (double)scaleFactor);
+                    float angleDegrees = (float)(t * 180.0 / Math.PI);
                     PointF point = new PointF(0.0f, 0.0f);
                     SolidBrush solidBrush = new SolidBrush(sdColor);
                     StringFormat stringFormat = new StringFormat();
-                    global::System.Drawing.Drawing2D.Matrix transform = grap.Transform;
                     grap.TextRenderingHint = global::System.Drawing.Text.TextRenderingHint.AntiAlias;
                     // The translation includes startX1 and startY1 here, while the general text
                     // above translates by h and v alone because the printing variant of the
                     // insert-point routine already takes the start offsets as inputs.
-                    grap.TranslateTransform(startX1 + x3, startY1 + y3);
-                    grap.RotateTransform(num3);
+                    grap.TranslateTransform(startX1 + offsetX, startY1 + offsetY);
+                    grap.RotateTransform(angleDegrees);
                     try
                     {
-                        grap.DrawString(str, font, (Brush)solidBrush, point, stringFormat);
+                        grap.DrawString(str, font, solidBrush, point, stringFormat);
                     }
                     catch (global::System.Exception ex)
                     {
                         ProjectData.SetProjectError(ex);
                         ProjectData.ClearProjectError();
                     }
-                    grap.RotateTransform(-num3);
-                    grap.TranslateTransform(-(startX1 + x3), -(startY1 + y3));
+                    grap.RotateTransform(-angleDegrees);
+                    grap.TranslateTransform(-(startX1 + offsetX), -(startY1 + offsetY));
                 }
                 return true;
             }
         }
 
         /// <summary>
-        /// Prints at a requested drawing scale. When DrawingScale is zero, num1 stays 1 and the pan
-        /// and zoom corrections are not applied to the centring origin.
+        /// Prints at a requested drawing scale. When DrawingScale is zero, extentRatio stays 1 and
+        /// the pan and zoom corrections are not applied to the centring origin.
         /// </summary>
         public bool RenderForPrinting2(global::System.Drawing.Graphics grap, double PrinterWidth_ModelSpace, double DrawingScale, double PanX, double PanY, double ZoomFactor, double PrinterSc, int NumColors = 0, int[] Colors = null, double[] Values = null, string[] Texts = null, string fmt = "", bool PrintText = false, int TFactor = 0)
         {
@@ -364,36 +349,36 @@ namespace ZENLELIX.ZenvoTia.DX11.Graphics
                 double x2 = 0.0;
                 double y1 = 0.0;
                 double y2 = 0.0;
-                double num1 = 1.0;
+                double extentRatio = 1.0;
                 if (DrawingScale != 0.0)
                 {
                     this.DXSystem.GetPresentLimitsNoMargin(ref x1, ref x2, ref y1, ref y2);
-                    // num1 is the ratio of the model extent to the printed width at the requested
-                    // scale. For example an extent of 20 with PrinterWidth_ModelSpace 10 and
-                    // DrawingScale 2 gives 20 / 10 / 2 = 1.
-                    num1 = Math.Abs(x1 - x2) / PrinterWidth_ModelSpace / DrawingScale;
+                    // extentRatio is the ratio of the model extent to the printed width at the
+                    // requested scale. For example an extent of 20 with PrinterWidth_ModelSpace 10
+                    // and DrawingScale 2 gives 20 / 10 / 2 = 1.
+                    extentRatio = Math.Abs(x1 - x2) / PrinterWidth_ModelSpace / DrawingScale;
                 }
                 SortedDictionary<int, strGIndex> indices = this.GeometricListsSorting();
                 grap.Clear(Color.White);
                 float width = grap.ClipBounds.Width;
                 float height = grap.ClipBounds.Height;
-                float val1_1 = Convert.ToSingle(this.DXSystem.Configuration.Width) / width;
-                float val1_2 = Convert.ToSingle(this.DXSystem.Configuration.Height) / height;
+                float widthRatio = Convert.ToSingle(this.DXSystem.Configuration.Width) / width;
+                float heightRatio = Convert.ToSingle(this.DXSystem.Configuration.Height) / height;
                 // The larger of the two ratios is taken so the whole view fits on the page in both
                 // directions while keeping its aspect ratio.
-                float num2 = Math.Max(val1_1, val1_2);
+                float fitFactor = Math.Max(widthRatio, heightRatio);
                 // Pan is scaled by PrinterSc over the model width; PanX shifts left and PanY
                 // shifts down, because the screen Y axis points down.
-                float startX = (float)((double)width / 2.0 - PanX * PrinterSc / PrinterWidth_ModelSpace - (double)Convert.ToSingle(this.DXSystem.Configuration.Width) / 2.0 / (double)num2);
-                float startY = (float)((double)height / 2.0 + PanY * PrinterSc / PrinterWidth_ModelSpace - (double)Convert.ToSingle(this.DXSystem.Configuration.Height) / 2.0 / (double)num2);
+                float startX = (float)((double)width / 2.0 - PanX * PrinterSc / PrinterWidth_ModelSpace - (double)Convert.ToSingle(this.DXSystem.Configuration.Width) / 2.0 / (double)fitFactor);
+                float startY = (float)((double)height / 2.0 + PanY * PrinterSc / PrinterWidth_ModelSpace - (double)Convert.ToSingle(this.DXSystem.Configuration.Height) / 2.0 / (double)fitFactor);
                 if (DrawingScale != 0.0)
                 {
                     startX = (float)((double)startX * ZoomFactor);
                     startY = (float)((double)startY * ZoomFactor);
                 }
-                // Dividing by num1 enlarges or shrinks the print so it matches the requested
+                // Dividing by extentRatio enlarges or shrinks the print so it matches the requested
                 // drawing scale.
-                float scaleFactor = num2 / (float)num1;
+                float scaleFactor = fitFactor / (float)extentRatio;
                 // Geometry is drawn before text and the legend so the labels land on top of it.
                 this.GeometricListPrinting(indices, ref grap, startX, startY, scaleFactor);
                 this.RenderingForPrinting_Text(ref grap, startX, startY, scaleFactor, PrinterSc);
@@ -405,31 +390,30 @@ namespace ZENLELIX.ZenvoTia.DX11.Graphics
                 {
                     // Each legend colour uses four legend lines, so 12 lines give 3 colours. The
                     // arrays are sized one larger so they can be used one-based.
-                    NumColors = (int)Math.Round(checked((double)this.DXNumberLegendLines / 4.0));
+                    NumColors = (int)Math.Round((double)this.DXNumberLegendLines / 4.0);
                     int dxNumberLegendText = this.DXNumberLegendTexts;
-                    Colors = new int[checked(NumColors + 1)];
-                    Values = new double[checked(NumColors + 1)];
+                    Colors = new int[NumColors + 1];
+                    Values = new double[NumColors + 1];
                     // Texts holds the legend label at index + 1, so slot 1 stays empty; the extra
                     // slot makes room for this shift.
-                    Texts = new string[checked(this.DXNumberLegendTexts + 1 + 1)];
+                    Texts = new string[this.DXNumberLegendTexts + 1 + 1];
                     fmt = "";
                     PrintText = true;
-                    int num3 = NumColors;
-                    for (int index = 1; index <= num3; ++index)
+                    int colorCount = NumColors;
+                    for (int index = 1; index <= colorCount; ++index)
                         Colors[index] = (int)Math.Round(this.DXLegendLines[7, 4 * (index - 1) + 1]);
                     try
                     {
-                        int num4 = dxNumberLegendText;
-                        for (int index = 1; index <= num4; ++index)
+                        int textCount = dxNumberLegendText;
+                        for (int index = 1; index <= textCount; ++index)
                             Texts[index + 1] = this.DXLegendTextData[index].a1;
                     }
                     catch (global::System.Exception ex)
                     {
                         ProjectData.SetProjectError(ex);
-                        global::System.Exception exception = ex;
                         // If reading the legend labels fails, a fresh array of empty labels is
                         // used so the legend still prints its colour bars.
-                        Texts = new string[checked(NumColors + 1 + 1)];
+                        Texts = new string[NumColors + 1 + 1];
                         ProjectData.ClearProjectError();
                     }
                     this.RenderingForPrinting_CreateLegend(grap, width, height, NumColors, Colors, Values, Texts, fmt, PrintText, TFactor);
@@ -449,9 +433,9 @@ namespace ZENLELIX.ZenvoTia.DX11.Graphics
             grap.Clear(Color.White);
             float width = grap.ClipBounds.Width;
             float height = grap.ClipBounds.Height;
-            float val1_1 = Convert.ToSingle(this.DXSystem.Configuration.Width) / width;
-            float val1_2 = Convert.ToSingle(this.DXSystem.Configuration.Height) / height;
-            float scaleFactor = global::System.Math.Max(val1_1, val1_2);
+            float widthRatio = Convert.ToSingle(this.DXSystem.Configuration.Width) / width;
+            float heightRatio = Convert.ToSingle(this.DXSystem.Configuration.Height) / height;
+            float scaleFactor = global::System.Math.Max(widthRatio, heightRatio);
             float startX = (float)((double)width / 2.0 - (double)Convert.ToSingle(this.DXSystem.Configuration.Width) / 2.0 / (double)scaleFactor);
             float startY = (float)((double)height / 2.0 - (double)Convert.ToSingle(this.DXSystem.Configuration.Height) / 2.0 / (double)scaleFactor);
             this.GeometricListPrinting(indices, ref grap, startX, startY, scaleFactor);
@@ -485,81 +469,81 @@ namespace ZENLELIX.ZenvoTia.DX11.Graphics
                 int jj = 0;
                 string formatstring = "";
                 global::System.Drawing.Font font = new global::System.Drawing.Font(this.FontName, 10f);
-                double num1 = 0.0;
-                double xMax = hh;
-                double num2 = (double)ww;
+                double originX = 0.0;
+                double pageHeight = hh;
+                double pageWidth = (double)ww;
                 // The bar height is 1.5 times the height of the letter E in the legend font, so
                 // the bar size follows the font.
-                double num3 = 1.5 * CurrentPrinterGraphics.MeasureString("E", font).Height;
-                double num4 = xMax - 2.0 * num3;
-                double num5 = xMax - 1.0 * num3;
-                int num6 = NumColors - 1;
+                double barHeight = 1.5 * CurrentPrinterGraphics.MeasureString("E", font).Height;
+                double barTop = pageHeight - 2.0 * barHeight;
+                double barBottom = pageHeight - 1.0 * barHeight;
+                int lastBar = NumColors - 1;
                 int index1 = 0;
-                while (index1 <= num6)
+                while (index1 <= lastBar)
                 {
-                    double left = num1 + num2 / (double)NumColors * (double)index1;
-                    double right = num1 + num2 / (double)NumColors * (double)(index1 + 1);
+                    double left = originX + pageWidth / (double)NumColors * (double)index1;
+                    double right = originX + pageWidth / (double)NumColors * (double)(index1 + 1);
                     // Colors is read one-based, so Colors[1] fills the first bar.
-                    Color color1 = ColorTranslator.FromOle(Colors[index1 + 1]);
-                    Pen pen = new Pen(color1);
-                    SolidBrush solidBrush = new SolidBrush(color1);
-                    CurrentPrinterGraphics.DrawRectangle(pen, (float)left, (float)num4, (float)(right - left), (float)(num5 - num4));
-                    CurrentPrinterGraphics.FillRectangle((Brush)solidBrush, (float)left, (float)num4, (float)(right - left), (float)(num5 - num4));
+                    Color barColor = ColorTranslator.FromOle(Colors[index1 + 1]);
+                    Pen pen = new Pen(barColor);
+                    SolidBrush solidBrush = new SolidBrush(barColor);
+                    CurrentPrinterGraphics.DrawRectangle(pen, (float)left, (float)barTop, (float)(right - left), (float)(barBottom - barTop));
+                    CurrentPrinterGraphics.FillRectangle(solidBrush, (float)left, (float)barTop, (float)(right - left), (float)(barBottom - barTop));
                     ++index1;
                 }
                 if (!PrintText)
                 {
-                    int num7;
+                    int digits;
                     if (Microsoft.VisualBasic.CompilerServices.Operators.CompareString(fmt, "", false) == 0)
                     {
-                        num7 = 3;
+                        digits = 3;
                         // The value labels span Values[2] to Values[NumColors], and the shared
                         // exponent and digit count are worked out from those two ends.
-                        this.EXPOVB(ref Values[2], ref Values[NumColors], ref IV, ref jj, ref num7, ref formatstring);
+                        this.EXPOVB(ref Values[2], ref Values[NumColors], ref IV, ref jj, ref digits, ref formatstring);
                     }
                     else
                     {
                         IV = 0;
                         formatstring = fmt;
                     }
-                    int num8 = NumColors;
+                    int lastValue = NumColors;
                     int index2 = 2;
-                    while (index2 <= num8)
+                    while (index2 <= lastValue)
                     {
                         // Each value is divided by 10^IV, so with IV = 3 the value 12500 prints as
                         // 12.5 with the format string. The label is centred on the boundary
                         // between bars.
-                        string str1 = Microsoft.VisualBasic.Strings.Format(Values[index2] / Math.Pow(10.0, (double)IV), formatstring);
-                        float x = (float)(num1 + num2 / (double)NumColors * (double)(index2 - 1) - 0.5 * (double)CurrentPrinterGraphics.MeasureString(str1, font).Width);
-                        float y = (float)(num4 + 0.25 * (double)CurrentPrinterGraphics.MeasureString(str1, font).Height);
-                        CurrentPrinterGraphics.DrawString(str1, font, Brushes.Black, x, y);
+                        string valueLabel = Microsoft.VisualBasic.Strings.Format(Values[index2] / Math.Pow(10.0, (double)IV), formatstring);
+                        float x = (float)(originX + pageWidth / (double)NumColors * (double)(index2 - 1) - 0.5 * (double)CurrentPrinterGraphics.MeasureString(valueLabel, font).Width);
+                        float y = (float)(barTop + 0.25 * (double)CurrentPrinterGraphics.MeasureString(valueLabel, font).Height);
+                        CurrentPrinterGraphics.DrawString(valueLabel, font, Brushes.Black, x, y);
                         ++index2;
                     }
                     if (IV != 0)
                     {
                         // The shared exponent is printed once at the right end of the legend, for
                         // example "E+3" or "E-6".
-                        string str2 = IV > 0 ? "E+" + Microsoft.VisualBasic.Strings.Format((object)IV, "") : "E" + Microsoft.VisualBasic.Strings.Format((object)IV, "");
-                        float x = (float)(num1 + num2 - 1.1 * (double)CurrentPrinterGraphics.MeasureString(str2, font).Width);
-                        float y = (float)(num4 + 0.25 * (double)CurrentPrinterGraphics.MeasureString(str2, font).Height);
-                        CurrentPrinterGraphics.DrawString(str2, font, Brushes.Black, x, y);
+                        string exponentLabel = IV > 0 ? "E+" + Microsoft.VisualBasic.Strings.Format(IV, "") : "E" + Microsoft.VisualBasic.Strings.Format(IV, "");
+                        float x = (float)(originX + pageWidth - 1.1 * (double)CurrentPrinterGraphics.MeasureString(exponentLabel, font).Width);
+                        float y = (float)(barTop + 0.25 * (double)CurrentPrinterGraphics.MeasureString(exponentLabel, font).Height);
+                        CurrentPrinterGraphics.DrawString(exponentLabel, font, Brushes.Black, x, y);
                     }
                 }
                 else
                 {
-                    int num9 = Microsoft.VisualBasic.Information.UBound((Array)Text, 1);
+                    int lastText = Microsoft.VisualBasic.Information.UBound(Text, 1);
                     int index2 = 1;
-                    while (index2 <= num9)
+                    while (index2 <= lastText)
                     {
                         string s = Text[index2];
-                        float num7 = 0.5f;
+                        float alignFactor = 0.5f;
                         // Label 16 is right-aligned instead of centred, so a label at that
                         // position ends at its anchor point.
                         if (index2 == 16)
-                            num7 = 1f;
-                        float x1 = (float)(num1 + num2 / (double)NumColors * (double)(index2 - 1) - checked((double)num7 * (double)CurrentPrinterGraphics.MeasureString(s, font).Width));
-                        float x2 = (float)(num4 + 0.25 * (double)CurrentPrinterGraphics.MeasureString(s, font).Height);
-                        CurrentPrinterGraphics.DrawString(s, font, Brushes.Black, x1, x2);
+                            alignFactor = 1f;
+                        float x = (float)(originX + pageWidth / (double)NumColors * (double)(index2 - 1) - (double)alignFactor * (double)CurrentPrinterGraphics.MeasureString(s, font).Width);
+                        float y = (float)(barTop + 0.25 * (double)CurrentPrinterGraphics.MeasureString(s, font).Height);
+                        CurrentPrinterGraphics.DrawString(s, font, Brushes.Black, x, y);
                         ++index2;
                     }
                 }
@@ -578,19 +562,19 @@ namespace ZENLELIX.ZenvoTia.DX11.Graphics
             {
                 IV = 0;
                 jj = NDIT - 1;
-                double num1 = 1E-20;
-                double num2 = Math.Abs(xMax);
-                if (num2 < Math.Abs(xMin))
-                    num2 = Math.Abs(xMin);
-                int num5 = 0;
-                if (!(num2 < num1))
+                double threshold = 1E-20;
+                double maxAbs = Math.Abs(xMax);
+                if (maxAbs < Math.Abs(xMin))
+                    maxAbs = Math.Abs(xMin);
+                int shift = 0;
+                if (!(maxAbs < threshold))
                 {
-                    IV = (int)Math.Round(ALog10(ref num2));
+                    IV = (int)Math.Round(ALog10(ref maxAbs));
                     // Adds half a unit in the last digit before taking the log again, so a value
                     // that rounds up to the next power of ten, such as 999.7 with 3 digits, gets
                     // the higher exponent.
-                    double num4 = num2 + 5.0 * Math.Pow(10.0, (double)(IV - NDIT));
-                    IV = checked((int)Math.Round(ALog10(ref num4)));
+                    double roundedUp = maxAbs + 5.0 * Math.Pow(10.0, (double)(IV - NDIT));
+                    IV = (int)Math.Round(ALog10(ref roundedUp));
                     if (IV != 0)
                     {
                         if (IV > 0)
@@ -598,28 +582,28 @@ namespace ZENLELIX.ZenvoTia.DX11.Graphics
                             // A positive exponent is rounded down to a multiple of 3 and the
                             // leftover is taken from the decimals. For example IV = 4 becomes 3
                             // and jj drops by 1.
-                            num5 = IV % 3;
-                            IV -= num5;
+                            shift = IV % 3;
+                            IV -= shift;
                         }
                         if (IV < 0)
                         {
                             // A negative exponent is moved further from zero to a multiple of 3.
                             // For example -4 becomes -6 and jj drops by 2.
                             IV = 0 - IV;
-                            num5 = IV % 3;
-                            if (num5 != 0)
-                                num5 = 3 - num5;
-                            IV = 0 - IV - num5;
+                            shift = IV % 3;
+                            if (shift != 0)
+                                shift = 3 - shift;
+                            IV = 0 - IV - shift;
                         }
                         // jj can become zero or negative, and then the loop below adds no digits,
                         // leaving the format string as "0.".
-                        jj -= num5;
+                        jj -= shift;
                     }
                 }
                 formatstring = "0.";
-                int num = jj;
+                int decimals = jj;
                 int index = 1;
-                while (index <= num)
+                while (index <= decimals)
                 {
                     formatstring += "0";
                     ++index;
@@ -675,8 +659,6 @@ namespace ZENLELIX.ZenvoTia.DX11.Graphics
             double y1 = 0.0;
             double y2 = 0.0;
             this.DXSystem.GetPresentLimitsNoMargin(ref x1, ref x2, ref y1, ref y2);
-            double num1 = Math.Abs(x1 - x2);
-            double num2 = Math.Abs(y1 - y2);
             return true;
         }
 
@@ -689,25 +671,25 @@ namespace ZENLELIX.ZenvoTia.DX11.Graphics
             grap.Clear(Color.White);
             float width = grap.ClipBounds.Width;
             float height = grap.ClipBounds.Height;
-            float num1 = this.DXSystem.Configuration.Width / width;
-            float num2 = this.DXSystem.Configuration.Height / height;
-            float num3 = Math.Max(num1, num2);
-            float num4 = (float)((double)width / 2.0 - (double)this.DXSystem.Configuration.Width / 2.0 / (double)num3);
-            float num5 = (float)((double)height / 2.0 - (double)this.DXSystem.Configuration.Height / 2.0 / (double)num3);
-            this.RenderForPrinting_Lines(grap, this.m_FrameLines, num4, num5, num3);
-            this.RenderForPrinting_WideLines(grap, this.m_FrameWideLines, num4, num5, num3);
-            this.RenderForPrinting_Lines(grap, this.m_Lines, num4, num5, num3);
-            this.RenderForPrinting_WideLines(grap, this.m_WideLines, num4, num5, num3);
-            this.RenderForPrinting_Lines(grap, this.m_GridLines, num4, num5, num3);
-            this.RenderForPrinting_UnShaddedAreas(grap, this.m_UnShaddedFrameAreas, num4, num5, num3);
-            UnShaddedNormalAreas.ModelFormat[] forPrintingXx1 = this.SortUnshaddedNormalAreasXX(this.m_UnShaddedFrameNormalAreas);
-            if (forPrintingXx1 != null)
-                this.RenderForPrinting_UnShaddedNoramlAreas(grap, forPrintingXx1, num4, num5, num3);
-            this.RenderForPrinting_UnShaddedAreas(grap, this.m_UnShaddedAreas, num4, num5, num3);
-            UnShaddedNormalAreas.ModelFormat[] forPrintingXx2 = this.SortUnshaddedNormalAreasXX();
-            if (forPrintingXx2 != null)
-                this.RenderForPrinting_UnShaddedNoramlAreas(grap, forPrintingXx2, num4, num5, num3);
-            this.RenderingForPrinting_Text(ref grap, num4, num5, num3);
+            float widthRatio = this.DXSystem.Configuration.Width / width;
+            float heightRatio = this.DXSystem.Configuration.Height / height;
+            float scaleFactor = Math.Max(widthRatio, heightRatio);
+            float startX = (float)((double)width / 2.0 - (double)this.DXSystem.Configuration.Width / 2.0 / (double)scaleFactor);
+            float startY = (float)((double)height / 2.0 - (double)this.DXSystem.Configuration.Height / 2.0 / (double)scaleFactor);
+            this.RenderForPrinting_Lines(grap, this.m_FrameLines, startX, startY, scaleFactor);
+            this.RenderForPrinting_WideLines(grap, this.m_FrameWideLines, startX, startY, scaleFactor);
+            this.RenderForPrinting_Lines(grap, this.m_Lines, startX, startY, scaleFactor);
+            this.RenderForPrinting_WideLines(grap, this.m_WideLines, startX, startY, scaleFactor);
+            this.RenderForPrinting_Lines(grap, this.m_GridLines, startX, startY, scaleFactor);
+            this.RenderForPrinting_UnShaddedAreas(grap, this.m_UnShaddedFrameAreas, startX, startY, scaleFactor);
+            UnShaddedNormalAreas.ModelFormat[] sortedFrameNormalAreas = this.SortUnshaddedNormalAreasXX(this.m_UnShaddedFrameNormalAreas);
+            if (sortedFrameNormalAreas != null)
+                this.RenderForPrinting_UnShaddedNoramlAreas(grap, sortedFrameNormalAreas, startX, startY, scaleFactor);
+            this.RenderForPrinting_UnShaddedAreas(grap, this.m_UnShaddedAreas, startX, startY, scaleFactor);
+            UnShaddedNormalAreas.ModelFormat[] sortedNormalAreas = this.SortUnshaddedNormalAreasXX();
+            if (sortedNormalAreas != null)
+                this.RenderForPrinting_UnShaddedNoramlAreas(grap, sortedNormalAreas, startX, startY, scaleFactor);
+            this.RenderingForPrinting_Text(ref grap, startX, startY, scaleFactor);
             grap.Flush();
             return true;
         }
