@@ -93,7 +93,7 @@ Namespace Factory
         ''' <summary>
         ''' Determines the file type/version and returns an instance of "Factory.cC2ModelFactory".
         ''' </summary>
-        Friend Shared Function GetModelFactory(ByVal inFileContents As String, ByRef outModelFactory As cC2ModelFactory, Optional ByVal inLoggerFont As cLogManager.eStoredFonts = CType(-1, cLogManager.eStoredFonts)) As Boolean
+        Friend Shared Function GetModelFactory(ByVal inFileContents As String, ByRef outModelFactory As cC2ModelFactory, Optional ByVal inLoggerFont As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
 
             ' outModelFactory is assigned only on success. On a False return it keeps whatever the
             ' caller passed in.
@@ -138,7 +138,7 @@ Namespace Factory
         ''' Determines the file type/version of the file.
         ''' </summary>
         ''' <returns>Returns true is the file version was determined, false if not.</returns>
-        Private Shared Function DetermineFileVersion(ByVal inFileContents As String, ByRef outFileVersionMajor As eC2FileVersionMajor, ByRef outFileVersionMinor As eC2FileVersionMinor, Optional ByVal inLoggerFont As cLogManager.eStoredFonts = CType(-1, cLogManager.eStoredFonts)) As Boolean
+        Private Shared Function DetermineFileVersion(ByVal inFileContents As String, ByRef outFileVersionMajor As eC2FileVersionMajor, ByRef outFileVersionMinor As eC2FileVersionMinor, Optional ByVal inLoggerFont As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
 
             ' Starts False so that every path not explicitly accepted reports failure. This covers
             ' no marker, an unparsable token, an unsupported version and an exception.

@@ -60,7 +60,7 @@ Namespace HeaderBlocks
         ''' Parsing stops at the first record that cannot be read and returns False. Bends completed
         ''' before that record stay in the list.
         ''' </summary>
-        Friend Overrides Function ParseHeaderBlockContents(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = -1) As Boolean
+        Friend Overrides Function ParseHeaderBlockContents(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
             Dim currentString As String = m_HeaderContents
 
             ' VB's string equality treats Nothing as "". Missing or empty content therefore yields
@@ -83,7 +83,7 @@ Namespace HeaderBlocks
         End Function
 
         Private Function ParseElementContents(inStartingString As String, ByRef outRemainingString As String,
-                                              Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = -1) As Boolean
+                                              Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
             Dim temporaryString As String = inStartingString
             Dim numBendsCurrently As Integer = Me.Bends.Count
 
@@ -198,7 +198,7 @@ Namespace HeaderBlocks
             ' The enum's underlying numbers are compared, so later minor versions must keep higher
             ' values in eC2FileVersionMinor. Files below version 2 have no overlay thickness
             ' field, and it keeps its default in the structure.
-            If CInt(m_VersionMinor) >= 2 Then
+            If m_VersionMinor >= cC2ModelFactory.eC2FileVersionMinor.V11 Then
                 If Not Me.ReadDouble(temporaryString, 13, bend.OverlayThickness, temporaryString) Then
                     If inGraphicalLoggingEnabled Then
                         cLogManager.LogManager.AddMessage($"Bend {bend} - Unable to read Bend Overlay Thickness",
@@ -304,7 +304,7 @@ Namespace HeaderBlocks
 
 #Region " Methods "
 
-        Friend MustOverride Function ParseHeaderBlockContents(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = -1) As Boolean
+        Friend MustOverride Function ParseHeaderBlockContents(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
 
         Public MustOverride Function ToHTML() As String
 
@@ -467,7 +467,7 @@ Namespace HeaderBlocks
         ''' Exactly 19 fields are read and any text after them is ignored. Text shorter than 247
         ''' characters fails at the first field that does not fit.
         ''' </summary>
-        Friend Overrides Function ParseHeaderBlockContents(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = -1) As Boolean
+        Friend Overrides Function ParseHeaderBlockContents(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
             Dim remainingString As String = Me.m_HeaderContents
 
             If Not Me.ReadInteger(remainingString, 13, Me.NumElements, remainingString) Then
@@ -707,7 +707,7 @@ Namespace HeaderBlocks
         ''' and True. A failed group stops the parse, while points from earlier groups stay in the
         ''' dictionary.
         ''' </summary>
-        Friend Overrides Function ParseHeaderBlockContents(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = -1) As Boolean
+        Friend Overrides Function ParseHeaderBlockContents(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
             Dim currentString As String = Me.m_HeaderContents
 
             Do Until currentString = ""
@@ -730,7 +730,7 @@ Namespace HeaderBlocks
         ''' caller's string is not updated.
         ''' </summary>
         Private Function ParseElementContents(inStartingString As String, ByRef outRemainingString As String,
-                                              Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = -1) As Boolean
+                                              Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
             Dim temporaryString As String = inStartingString
             Dim numPointsCurrently As Integer
             Dim nodeNumber As Integer

@@ -35,7 +35,7 @@ Public Class cC2HeaderBlock_Allowables_V5
     ''' failure stay in Allowables and are not rolled back. An empty header skips the loop and
     ''' returns True with no records added.
     ''' </summary>
-    Friend Overrides Function ParseHeaderBlockContents(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As Logger.cLogManager.eStoredFonts = -1) As Boolean
+    Friend Overrides Function ParseHeaderBlockContents(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As Logger.cLogManager.eStoredFonts = Logger.cLogManager.eStoredFonts.using_log_settings) As Boolean
 
         ' Works on a copy so m_HeaderContents keeps the full block text for any later use.
         Dim lcRemainingString As String = m_HeaderContents
@@ -77,7 +77,7 @@ Public Class cC2HeaderBlock_Allowables_V5
     ''' list. On success, outRemainingString receives the text after this record. On failure, it is
     ''' left unchanged and the method returns False.
     ''' </summary>
-    Private Function ParseElementContents(inStartingString As String, ByRef outRemainingString As String, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As Logger.cLogManager.eStoredFonts = -1) As Boolean
+    Private Function ParseElementContents(inStartingString As String, ByRef outRemainingString As String, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As Logger.cLogManager.eStoredFonts = Logger.cLogManager.eStoredFonts.using_log_settings) As Boolean
 
         ' Every read below takes this value, returns the shortened text through its last argument,
         ' and is assigned back here. Fields are therefore found only by their order: reordering,

@@ -30,7 +30,7 @@ Namespace HeaderBlocks
 
     End Sub
 
-    Friend Overrides Function ParseHeaderBlockContents(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = CType(-1, cLogManager.eStoredFonts)) As Boolean
+    Friend Overrides Function ParseHeaderBlockContents(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
       '---Function Variables---
 
       '---Function Code---
@@ -52,7 +52,7 @@ Namespace HeaderBlocks
       Return True
     End Function
 
-    Private Function ParseElementContents(ByVal inStartingString As String, ByRef outRemainingString As String, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = CType(-1, cLogManager.eStoredFonts)) As Boolean
+    Private Function ParseElementContents(ByVal inStartingString As String, ByRef outRemainingString As String, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
       '---Function Variables---
       Dim l_WorkingString As String = inStartingString
       ' This is the zero-based index of the entry being parsed, because it is read before the

@@ -44,7 +44,7 @@ Namespace HeaderBlocks
         ''' field ends the parse with False, but pairs read before it stay in Equipment. An empty
         ''' section yields no pairs and True.
         ''' </summary>
-        Friend Overrides Function ParseHeaderBlockContents(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = CType(-1, cLogManager.eStoredFonts)) As Boolean
+        Friend Overrides Function ParseHeaderBlockContents(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
             Dim strRemainingText As String = m_HeaderContents
             While strRemainingText <> ""
                 If Not ParseElementContents(strRemainingText, strRemainingText, inGraphicalLoggingEnabled, inMessageFormat) Then
@@ -58,7 +58,7 @@ Namespace HeaderBlocks
             Return True
         End Function
 
-        Private Function ParseElementContents(ByVal inStartingString As String, ByRef outRemainingString As String, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = CType(-1, cLogManager.eStoredFonts)) As Boolean
+        Private Function ParseElementContents(ByVal inStartingString As String, ByRef outRemainingString As String, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
             Dim strWorkingText = inStartingString
             ' This is the count before the add, so log messages number pairs from zero while
             ' ToHTML numbers them from one.
@@ -90,7 +90,7 @@ Namespace HeaderBlocks
         ''' wide, in the fixed order below. inEquipmentIndex and inItemIndex only label log
         ''' messages. On failure outData keeps the fields read so far, but the caller discards it.
         ''' </summary>
-        Private Function ParseElementContents_Single(ByVal inEquipmentIndex As Integer, ByVal inItemIndex As Integer, ByVal inStartingString As String, ByRef outRemainingString As String, ByRef outData As sC2Equipment, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = CType(-1, cLogManager.eStoredFonts)) As Boolean
+        Private Function ParseElementContents_Single(ByVal inEquipmentIndex As Integer, ByVal inItemIndex As Integer, ByVal inStartingString As String, ByRef outRemainingString As String, ByRef outData As sC2Equipment, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
             Dim strWorkingText = inStartingString
 
             ' Each read hands back the text after its field, so reordering these calls shifts

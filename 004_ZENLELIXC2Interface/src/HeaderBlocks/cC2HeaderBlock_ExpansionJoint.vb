@@ -36,7 +36,7 @@ Namespace HeaderBlocks
         ''' False, and joints already added stay in the list. An empty section gives no joints and
         ''' True.
         ''' </summary>
-        Friend Overrides Function ParseHeaderBlockContents(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = CType(-1, cLogManager.eStoredFonts)) As Boolean
+        Friend Overrides Function ParseHeaderBlockContents(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
             Dim strRemainingText As String = m_HeaderContents
             While strRemainingText <> ""
                 If Not ParseElementContents(strRemainingText, strRemainingText, inGraphicalLoggingEnabled, inMessageFormat) Then
@@ -48,7 +48,7 @@ Namespace HeaderBlocks
             Return True
         End Function
 
-        Private Function ParseElementContents(ByVal inStartingString As String, ByRef outRemainingString As String, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = CType(-1, cLogManager.eStoredFonts)) As Boolean
+        Private Function ParseElementContents(ByVal inStartingString As String, ByRef outRemainingString As String, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
             Dim strWorkingText = inStartingString
             ' This is the zero-based count before the add; ToHTML numbers the same joint from one.
             Dim intExpansionJointIndex = Me.ExpansionJoints.Count

@@ -33,7 +33,7 @@ Namespace HeaderBlocks
 
         ''' <summary>Parses the header block contents into flange elements.</summary>
         Friend Overrides Function ParseHeaderBlockContents(Optional ByVal inGraphicalLoggingEnabled As Boolean = True,
-                                                           Optional ByVal inMessageFormat As cLogManager.eStoredFonts = CType(-1, cLogManager.eStoredFonts)) As Boolean
+                                                           Optional ByVal inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
             ' This works on a local reference. Strings are immutable, so consuming it in the loop
             ' leaves m_HeaderContents unchanged.
             Dim tStartingString As String = MyBase.m_HeaderContents
@@ -65,7 +65,7 @@ Namespace HeaderBlocks
         ''' <summary>Method to parse the header block.  The header block content is assumed to start with the flange element.</summary>
         Private Function ParseElementContents(ByVal inStartingString As String, ByRef outRemainingString As String,
                                               Optional ByVal inGraphicalLoggingEnabled As Boolean = True,
-                                              Optional ByVal inMessageFormat As cLogManager.eStoredFonts = CType(-1, cLogManager.eStoredFonts)) As Boolean
+                                              Optional ByVal inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
             Dim t1 As String = inStartingString
             ' This is taken before the new record is added, so it is the zero-based index of the
             ' flange being read, and the first flange is logged as "Flange 0". ToHTML numbers rows

@@ -29,7 +29,7 @@ Namespace HeaderBlocks
     End Sub
 
 #Region " Parse & Generation "
-    Friend Overrides Function ParseHeaderBlockContents(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = CType(-1, cLogManager.eStoredFonts)) As Boolean
+    Friend Overrides Function ParseHeaderBlockContents(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
 
       Dim lResult As Boolean
       Dim lRemainingString As String
@@ -60,7 +60,7 @@ Namespace HeaderBlocks
 
     Private Function ParseElementContents(ByVal inStartingString As String, ByRef outRemainingString As String,
                                Optional ByVal inGraphicalLoggingEnabled As Boolean = True,
-                               Optional ByVal inMessageFormat As cLogManager.eStoredFonts = CType(-1, cLogManager.eStoredFonts)) As Boolean
+                               Optional ByVal inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
 
       Dim lWorkingString As String
       Dim lForceMoment As Structures.sC2ForceMoment

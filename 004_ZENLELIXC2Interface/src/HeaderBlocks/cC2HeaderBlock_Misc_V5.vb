@@ -32,7 +32,7 @@ Namespace HeaderBlocks
         '=========================================================================================
         ' Overrides
         '-----------------------------------------------------------------------------------------
-        Friend Overrides Function ParseHeaderBlockContents(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = CType(-1, cLogManager.eStoredFonts)) As Boolean
+        Friend Overrides Function ParseHeaderBlockContents(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
             ' Each step takes currentContent and writes the unread remainder back into the same
             ' variable, so the steps must run in this order. The first failing step ends the parse
             ' with False. Records already added by earlier steps, or by earlier iterations of the
@@ -60,7 +60,7 @@ Namespace HeaderBlocks
 
             Return True
         End Function
-        Private Function ParseElementContents_Element(ByVal inStartingString As String, ByRef outRemainingString As String, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = CType(-1, cLogManager.eStoredFonts)) As Boolean
+        Private Function ParseElementContents_Element(ByVal inStartingString As String, ByRef outRemainingString As String, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
             Dim currentContent As String = inStartingString
 
             ' Read Elements Data
@@ -94,7 +94,7 @@ Namespace HeaderBlocks
         ''' nozzle record is 20 reads of width 13, which is 260 characters if each read consumes its
         ''' full width.
         ''' </summary>
-        Private Function ParseElementContents_Nozzle(ByVal inStartingString As String, ByRef outRemainingString As String, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = CType(-1, cLogManager.eStoredFonts)) As Boolean
+        Private Function ParseElementContents_Nozzle(ByVal inStartingString As String, ByRef outRemainingString As String, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
             Dim currentContent As String = inStartingString
 
             ' Check for nozzle records
@@ -166,7 +166,7 @@ Namespace HeaderBlocks
         ''' and 19 to 22 of the Part 2 table. Fields 1 to 3 were already read by the caller.
         ''' inDataIndex is the 1-based record number and is used only in log messages.
         ''' </summary>
-        Private Function ParseElementContents_Nozzle_WRC297(ByVal inDataIndex As Integer, ByVal inStartingString As String, ByRef outRemainingString As String, ByRef outData As sC2Misc_NozzleData, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = CType(-1, cLogManager.eStoredFonts)) As Boolean
+        Private Function ParseElementContents_Nozzle_WRC297(ByVal inDataIndex As Integer, ByVal inStartingString As String, ByRef outRemainingString As String, ByRef outData As sC2Misc_NozzleData, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
             Dim currentContent As String = inStartingString
 
             If Not ReadDouble(currentContent, 13, outData.WRC297_NozzleOutsideDiameter, currentContent) Then
@@ -257,7 +257,7 @@ Namespace HeaderBlocks
         ''' 8, and fields 9 and 12 are integers. Each reader must keep its own field order, because
         ''' the layouts differ only in the types and positions of these fields.
         ''' </summary>
-        Private Function ParseElementContents_Nozzle_API650(ByVal inDataIndex As Integer, ByVal inStartingString As String, ByRef outRemainingString As String, ByRef outData As sC2Misc_NozzleData, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = CType(-1, cLogManager.eStoredFonts)) As Boolean
+        Private Function ParseElementContents_Nozzle_API650(ByVal inDataIndex As Integer, ByVal inStartingString As String, ByRef outRemainingString As String, ByRef outData As sC2Misc_NozzleData, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
             Dim currentContent As String = inStartingString
 
             If Not ReadDouble(currentContent, 13, outData.API650_NozzleOutsideDiameter, currentContent) Then
@@ -345,7 +345,7 @@ Namespace HeaderBlocks
         ''' Reads the 17 stored fields of a PD 5500 nozzle. The field positions follow WRC-297
         ''' except for field 5.
         ''' </summary>
-        Private Function ParseElementContents_Nozzle_PD5500(ByVal inDataIndex As Integer, ByVal inStartingString As String, ByRef outRemainingString As String, ByRef outData As sC2Misc_NozzleData, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = CType(-1, cLogManager.eStoredFonts)) As Boolean
+        Private Function ParseElementContents_Nozzle_PD5500(ByVal inDataIndex As Integer, ByVal inStartingString As String, ByRef outRemainingString As String, ByRef outData As sC2Misc_NozzleData, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
             Dim currentContent As String = inStartingString
 
             If Not ReadDouble(currentContent, 13, outData.PD5500_NozzleOutsideDiameter, currentContent) Then
@@ -432,7 +432,7 @@ Namespace HeaderBlocks
         ''' Reads the 17 stored fields of a custom nozzle. Fields 9 to 11 and 15 are spares read as
         ''' strings, and fields 19 to 22 hold four stiffness values instead of spares.
         ''' </summary>
-        Private Function ParseElementContents_Nozzle_Custom(ByVal inDataIndex As Integer, ByVal inStartingString As String, ByRef outRemainingString As String, ByRef outData As sC2Misc_NozzleData, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = CType(-1, cLogManager.eStoredFonts)) As Boolean
+        Private Function ParseElementContents_Nozzle_Custom(ByVal inDataIndex As Integer, ByVal inStartingString As String, ByRef outRemainingString As String, ByRef outData As sC2Misc_NozzleData, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
             Dim currentContent As String = inStartingString
 
             If Not ReadDouble(currentContent, 13, outData.Custom_NozzleOutsideDiameter, currentContent) Then
@@ -519,7 +519,7 @@ Namespace HeaderBlocks
         ''' fields numbered 12 to 35. The ID markers below carry those numbers, and they match the
         ''' column numbers used in ToHTML.
         ''' </summary>
-        Private Function ParseElementContents_Hanger(ByVal inStartingString As String, ByRef outRemainingString As String, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = CType(-1, cLogManager.eStoredFonts)) As Boolean
+        Private Function ParseElementContents_Hanger(ByVal inStartingString As String, ByRef outRemainingString As String, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
             Dim currentContent As String = inStartingString
 
             ' Check for hanger records
@@ -852,7 +852,7 @@ Namespace HeaderBlocks
         ''' into ExecutionOptions, so a failure partway leaves the earlier fields set and the later
         ''' ones as they were.
         ''' </summary>
-        Private Function ParseElementContents_ExecutionOptions(ByVal inStartingString As String, ByRef outRemainingString As String, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = CType(-1, cLogManager.eStoredFonts)) As Boolean
+        Private Function ParseElementContents_ExecutionOptions(ByVal inStartingString As String, ByRef outRemainingString As String, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
             Dim currentContent As String = inStartingString
 
             If Not ReadInteger(currentContent, 13, ExecutionOptions.PrintForcesOnRigidsAndExpansionJoints, currentContent) Then

@@ -34,7 +34,7 @@ Namespace HeaderBlocks
         ''' entries and True. The first bad entry returns False, and entries parsed before it stay
         ''' in Offsets.
         ''' </summary>
-        Friend Overrides Function ParseHeaderBlockContents(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = CType(-1, cLogManager.eStoredFonts)) As Boolean
+        Friend Overrides Function ParseHeaderBlockContents(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
 
             Dim lStartingString = m_HeaderContents
             Dim lRemainingString As String = ""
@@ -57,7 +57,7 @@ Namespace HeaderBlocks
 
         End Function
 
-        Private Function ParseElementContents(inStartingString As String, ByRef outRemainingString As String, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = CType(-1, cLogManager.eStoredFonts)) As Boolean
+        Private Function ParseElementContents(inStartingString As String, ByRef outRemainingString As String, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
 
             Dim lStartingString = inStartingString
             ' Zero-based count taken before the add, so log messages number entries from 0. ToHTML

@@ -33,7 +33,7 @@ Namespace HeaderBlocks
         ''' entries and True. The first bad entry returns False, and earlier entries remain in
         ''' Reducers.
         ''' </summary>
-        Friend Overrides Function ParseHeaderBlockContents(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = CType(-1, cLogManager.eStoredFonts)) As Boolean
+        Friend Overrides Function ParseHeaderBlockContents(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
 
             Dim lStartingString = m_HeaderContents
             Dim lRemainingString As String = ""
@@ -54,7 +54,7 @@ Namespace HeaderBlocks
 
         End Function
 
-        Private Function ParseElementContents(inStartingString As String, ByRef outRemainingString As String, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = CType(-1, cLogManager.eStoredFonts)) As Boolean
+        Private Function ParseElementContents(inStartingString As String, ByRef outRemainingString As String, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
 
             Dim lStartingString = inStartingString
             ' Zero-based index for log messages; ToHTML shows the same entry as index + 1.

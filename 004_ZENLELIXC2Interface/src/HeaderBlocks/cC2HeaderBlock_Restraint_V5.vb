@@ -19,7 +19,7 @@ Public Class cC2HeaderBlock_Restraint_V5
     ''' Tries the fixed-width layout first and falls back to whitespace-separated lines only if that
     ''' fails. Returns True if either layout parses the whole block.
     ''' </summary>
-    Friend Overrides Function ParseHeaderBlockContents(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = CType(-1, cLogManager.eStoredFonts)) As Boolean
+    Friend Overrides Function ParseHeaderBlockContents(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
         'pull out each restraint in turn
 
         ParseHeaderBlockContents = False
@@ -41,7 +41,7 @@ Public Class cC2HeaderBlock_Restraint_V5
         End If
     End Function
 
-    Private Function ParseHeaderBlockContents_FixedWidth(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = CType(-1, cLogManager.eStoredFonts)) As Boolean
+    Private Function ParseHeaderBlockContents_FixedWidth(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
         'pull out each restraint in turn
 
         Dim lRemainingString As String = m_HeaderContents
@@ -61,7 +61,7 @@ Public Class cC2HeaderBlock_Restraint_V5
     End Function
 
 
-    Private Function ParseElementContents_FixedWidth(inStartingString As String, ByRef outRemainingString As String, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = CType(-1, cLogManager.eStoredFonts)) As Boolean
+    Private Function ParseElementContents_FixedWidth(inStartingString As String, ByRef outRemainingString As String, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
 
         Dim lRemainingString As String = inStartingString
         ' Restraints.Count counts groups, so this index in the log messages is a group count
@@ -173,7 +173,7 @@ Public Class cC2HeaderBlock_Restraint_V5
         Return True
     End Function
 
-    Private Function ParseHeaderBlockContents_WhiteSpaceSeparators(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = CType(-1, cLogManager.eStoredFonts)) As Boolean
+    Private Function ParseHeaderBlockContents_WhiteSpaceSeparators(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
 
         Dim lNumRestraintLines As Integer = m_HeaderContentsLines.Count
 
@@ -195,7 +195,7 @@ Public Class cC2HeaderBlock_Restraint_V5
         Return True
     End Function
 
-    Private Function ParseElementContents_WhiteSpaceSeparators(ByRef inStartLine As Integer, ByRef inLines As List(Of String), Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = CType(-1, cLogManager.eStoredFonts)) As Boolean
+    Private Function ParseElementContents_WhiteSpaceSeparators(ByRef inStartLine As Integer, ByRef inLines As List(Of String), Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
 
         Dim lRestraintIndex As Integer = Restraints.Count
 

@@ -28,7 +28,7 @@ Friend Class cC2HeaderBlock_Rigid_V5
         MyBase.New(inBlockGenerationData, inVersionMinor)
     End Sub
 
-    Friend Overrides Function ParseHeaderBlockContents(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As PropGrid.Logger.cLogManager.eStoredFonts = CType(-1, PropGrid.Logger.cLogManager.eStoredFonts)) As Boolean
+    Friend Overrides Function ParseHeaderBlockContents(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As PropGrid.Logger.cLogManager.eStoredFonts = PropGrid.Logger.cLogManager.eStoredFonts.using_log_settings) As Boolean
         Dim lRemainingString As String = m_HeaderContents
         ' Each pass reads one rigid element from the front of the string and hands back the rest.
         ' An empty block gives no elements and returns True.
@@ -40,7 +40,7 @@ Friend Class cC2HeaderBlock_Rigid_V5
         Return True
     End Function
 
-    Public Function ParseElementContents(ByVal inStartingString As String, ByRef outRemainingString As String, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As PropGrid.Logger.cLogManager.eStoredFonts = CType(-1, PropGrid.Logger.cLogManager.eStoredFonts)) As Boolean
+    Public Function ParseElementContents(ByVal inStartingString As String, ByRef outRemainingString As String, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As PropGrid.Logger.cLogManager.eStoredFonts = PropGrid.Logger.cLogManager.eStoredFonts.using_log_settings) As Boolean
         Dim lRemainingString As String = inStartingString
         Dim lCurrentElement As New sC2Rigid
         Dim lCurrentIndex As Integer = RigidElements.Count

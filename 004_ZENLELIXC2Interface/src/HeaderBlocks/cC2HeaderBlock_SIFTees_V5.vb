@@ -39,7 +39,7 @@ Namespace HeaderBlocks
         ''' zero records and True. Parsing stops at the first record that fails and returns False,
         ''' but records already added to SIFTees stay there.
         ''' </summary>
-        Friend Overrides Function ParseHeaderBlockContents(Optional ByVal inGraphicalLoggingEnabled As Boolean = True, Optional ByVal inMessageFormat As cLogManager.eStoredFonts = -1) As Boolean
+        Friend Overrides Function ParseHeaderBlockContents(Optional ByVal inGraphicalLoggingEnabled As Boolean = True, Optional ByVal inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
             Dim RemainingString As String = Me.m_HeaderContents
             While RemainingString <> ""
                 ' The same variable is passed as input and as the ByRef output, so each successful
@@ -59,7 +59,7 @@ Namespace HeaderBlocks
         ''' remainder to the next, so swapping, adding or dropping a read shifts every later field
         ''' and every following record.
         ''' </summary>
-        Private Function ParseElementContents(ByVal inStartingString As String, ByRef outRemainingString As String, Optional ByVal inGraphicalLoggingEnabled As Boolean = True, Optional ByVal inMessageFormat As cLogManager.eStoredFonts = -1) As Boolean
+        Private Function ParseElementContents(ByVal inStartingString As String, ByRef outRemainingString As String, Optional ByVal inGraphicalLoggingEnabled As Boolean = True, Optional ByVal inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
             Dim RemainingString As String = inStartingString
             ' This is the zero-based position the record will take in SIFTees. The HTML table
             ' numbers the same record one higher, so a log message about SIF Tee 0 refers to row

@@ -38,7 +38,7 @@ Namespace HeaderBlocks
         ''' Reads one record per call until no text is left. Empty contents give zero records and
         ''' True. On failure, loads already added stay in UniformLoads.
         ''' </summary>
-        Friend Overrides Function ParseHeaderBlockContents(Optional ByVal inGraphicalLoggingEnabled As Boolean = True, Optional ByVal inMessageFormat As cLogManager.eStoredFonts = -1) As Boolean
+        Friend Overrides Function ParseHeaderBlockContents(Optional ByVal inGraphicalLoggingEnabled As Boolean = True, Optional ByVal inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
             Dim RemainingString As String = Me.m_HeaderContents
             While RemainingString <> ""
                 If Not ParseElementContents(RemainingString, RemainingString, inGraphicalLoggingEnabled:=inGraphicalLoggingEnabled, inMessageFormat:=inMessageFormat) Then
@@ -51,7 +51,7 @@ Namespace HeaderBlocks
             Return True
         End Function
 
-        Private Function ParseElementContents(ByVal inStartingString As String, ByRef outRemainingString As String, Optional ByVal inGraphicalLoggingEnabled As Boolean = True, Optional ByVal inMessageFormat As cLogManager.eStoredFonts = -1) As Boolean
+        Private Function ParseElementContents(ByVal inStartingString As String, ByRef outRemainingString As String, Optional ByVal inGraphicalLoggingEnabled As Boolean = True, Optional ByVal inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
             Dim RemainingString As String = inStartingString
             ' This is zero-based; the table shows the record as id(CurrentID + 1).
             Dim CurrentID As Integer = Me.UniformLoads.Count

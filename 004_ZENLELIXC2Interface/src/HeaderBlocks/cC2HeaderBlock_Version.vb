@@ -52,7 +52,7 @@ Namespace HeaderBlocks
         ''' one. Parsing stops at the first failure and returns False; fields read before that
         ''' failure keep their values.
         ''' </summary>
-        Friend Overrides Function ParseHeaderBlockContents(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = CType(-1, cLogManager.eStoredFonts)) As Boolean
+        Friend Overrides Function ParseHeaderBlockContents(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
 
             ' Setup
             Dim tWorkingString As String = m_HeaderContents

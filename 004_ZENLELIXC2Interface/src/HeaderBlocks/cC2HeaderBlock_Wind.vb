@@ -45,7 +45,7 @@ Namespace HeaderBlocks
             MyBase.New(inBlockGenerationData, inVersionMinor)
         End Sub
 
-        Friend Overrides Function ParseHeaderBlockContents(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = CType(-1, cLogManager.eStoredFonts)) As Boolean
+        Friend Overrides Function ParseHeaderBlockContents(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
 
             ' Setup
             Dim tWorkingString As String = m_HeaderContents
@@ -75,7 +75,7 @@ Namespace HeaderBlocks
         ''' Reads one entry: an integer entry type, then five doubles, each as a field of width 13.
         ''' The remaining text is handed back only on success.
         ''' </summary>
-        Private Function ParseElementContents(ByVal inStartingString As String, ByRef outRemainingString As String, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = CType(-1, cLogManager.eStoredFonts)) As Boolean
+        Private Function ParseElementContents(ByVal inStartingString As String, ByRef outRemainingString As String, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
 
             ' Setup
             Dim tWorkingString As String = inStartingString
