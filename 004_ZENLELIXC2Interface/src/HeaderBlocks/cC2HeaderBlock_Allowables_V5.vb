@@ -1587,7 +1587,7 @@ Public Class cC2HeaderBlock_Allowables_V5
             For lcSpacerIndex As Integer = 127 To 153
                 ' The cells are left blank because the parser discards the content of items 127 to
                 ' 153.
-                lcRet += String.Format("<td></td>")
+                lcRet += "<td></td>"
             Next
 
             lcRet += "</tr>"

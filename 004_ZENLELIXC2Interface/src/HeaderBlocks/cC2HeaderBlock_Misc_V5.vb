@@ -541,51 +541,51 @@ Namespace HeaderBlocks
                 ' width. Integers and doubles are mixed, and each field must be read with the
                 ' reader matching its stored kind to keep the position right.
                 If Not ReadInteger(currentContent, 13, .DefaultHangerTable, currentContent) Then
-                    If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage(String.Format("Misc Hanger Data - Unable to read Default Hanger Table"), eMessageLevel.Error, inMessageFormat)
+                    If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Misc Hanger Data - Unable to read Default Hanger Table", eMessageLevel.Error, inMessageFormat)
                     Return False
                 End If
                 If Not ReadDouble(currentContent, 13, .DefaultAllowedLoadVariation, currentContent) Then
-                    If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage(String.Format("Misc Hanger Data - Unable to read Default Allowed Load Variation"), eMessageLevel.Error, inMessageFormat)
+                    If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Misc Hanger Data - Unable to read Default Allowed Load Variation", eMessageLevel.Error, inMessageFormat)
                     Return False
                 End If
                 If Not ReadDouble(currentContent, 13, .DefaultRigidSupportDisplacementCriteria, currentContent) Then
-                    If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage(String.Format("Misc Hanger Data - Unable to read Default for Rigid Support Displacement Criteria"), eMessageLevel.Error, inMessageFormat)
+                    If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Misc Hanger Data - Unable to read Default for Rigid Support Displacement Criteria", eMessageLevel.Error, inMessageFormat)
                     Return False
                 End If
                 If Not ReadDouble(currentContent, 13, .DefaultMaxAllowedTravel, currentContent) Then
-                    If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage(String.Format("Misc Hanger Data - Unable to read Deafult for Maximum Allowed Travel"), eMessageLevel.Error, inMessageFormat)
+                    If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Misc Hanger Data - Unable to read Deafult for Maximum Allowed Travel", eMessageLevel.Error, inMessageFormat)
                     Return False
                 End If
                 If Not ReadDouble(currentContent, 13, .AllowShortRangeSprings, currentContent) Then
-                    If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage(String.Format("Misc Hanger Data - Unable to read Default for Allowable Short Range Springs"), eMessageLevel.Error, inMessageFormat)
+                    If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Misc Hanger Data - Unable to read Default for Allowable Short Range Springs", eMessageLevel.Error, inMessageFormat)
                     Return False
                 End If
                 If Not ReadDouble(currentContent, 13, .DefaultMultiLoadCaseDesignOption, currentContent) Then
-                    If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage(String.Format("Misc Hanger Data - Unable to read Default for Multi-Load Case Design Options"), eMessageLevel.Error, inMessageFormat)
+                    If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Misc Hanger Data - Unable to read Default for Multi-Load Case Design Options", eMessageLevel.Error, inMessageFormat)
                     Return False
                 End If
                 ' Like the other common settings, this value is stored and shown but does not
                 ' affect how much of the stream is read.
                 If Not ReadInteger(currentContent, 13, .DefaultNumOfHangerDesignOperatingCases, currentContent) Then
-                    If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage(String.Format("Misc Hanger Data - Unable to read Default Number of Hanger Design Operating Cases"), eMessageLevel.Error, inMessageFormat)
+                    If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Misc Hanger Data - Unable to read Default Number of Hanger Design Operating Cases", eMessageLevel.Error, inMessageFormat)
                     Return False
                 End If
                 If Not ReadInteger(currentContent, 13, .DefaultColdLoadCalculationSwitch, currentContent) Then
-                    If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage(String.Format("Misc Hanger Data - Unable to read Default Cold Load Calculation Switch"), eMessageLevel.Error, inMessageFormat)
+                    If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Misc Hanger Data - Unable to read Default Cold Load Calculation Switch", eMessageLevel.Error, inMessageFormat)
                     Return False
                 End If
                 ' This count is only stored for display. It does not change how many per-hanger
                 ' fields are read below; that number depends on NumHangers alone.
                 If Not ReadInteger(currentContent, 13, .NumHangerOperatingLoads, currentContent) Then
-                    If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage(String.Format("Misc Hanger Data - Unable to read Number of Hanger Operating Loads"), eMessageLevel.Error, inMessageFormat)
+                    If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Misc Hanger Data - Unable to read Number of Hanger Operating Loads", eMessageLevel.Error, inMessageFormat)
                     Return False
                 End If
                 If Not ReadInteger(currentContent, 13, .LoadCaseDefinitingActualColdLoads, currentContent) Then
-                    If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage(String.Format("Misc Hanger Data - Unable to read Load Case Defining Actual Cold Loads"), eMessageLevel.Error, inMessageFormat)
+                    If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Misc Hanger Data - Unable to read Load Case Defining Actual Cold Loads", eMessageLevel.Error, inMessageFormat)
                     Return False
                 End If
                 If Not ReadInteger(currentContent, 13, .MultiLoadCaseDesignOption, currentContent) Then
-                    If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage(String.Format("Misc Hanger Data - Unable to read Multi-Load Case Design Option"), eMessageLevel.Error, inMessageFormat)
+                    If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Misc Hanger Data - Unable to read Multi-Load Case Design Option", eMessageLevel.Error, inMessageFormat)
                     Return False
                 End If
 
@@ -856,75 +856,75 @@ Namespace HeaderBlocks
             Dim currentContent As String = inStartingString
 
             If Not ReadInteger(currentContent, 13, ExecutionOptions.PrintForcesOnRigidsAndExpansionJoints, currentContent) Then
-                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage(String.Format("Misc Execution Options - Unable to read Print Forces on Rigids And Expansion Joints"), eMessageLevel.Error, inMessageFormat)
+                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Misc Execution Options - Unable to read Print Forces on Rigids And Expansion Joints", eMessageLevel.Error, inMessageFormat)
                 Return False
             End If
             If Not ReadInteger(currentContent, 13, ExecutionOptions.PrintAlphasAndPipePropsDuringErrorChecking, currentContent) Then
-                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage(String.Format("Misc Execution Options - Unable to read Print Alphas And Pipe Props During Error Checking"), eMessageLevel.Error, inMessageFormat)
+                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Misc Execution Options - Unable to read Print Alphas And Pipe Props During Error Checking", eMessageLevel.Error, inMessageFormat)
                 Return False
             End If
             If Not ReadInteger(currentContent, 13, ExecutionOptions.ActiveBourdonPressureEffects, currentContent) Then
-                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage(String.Format("Misc Execution Options - Unable to read Activate Bourdon Pressure Effects"), eMessageLevel.Error, inMessageFormat)
+                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Misc Execution Options - Unable to read Activate Bourdon Pressure Effects", eMessageLevel.Error, inMessageFormat)
                 Return False
             End If
             If Not ReadInteger(currentContent, 13, ExecutionOptions.ActivateBranchErrorAndCoordinatePromps, currentContent) Then
-                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage(String.Format("Misc Execution Options - Unable to read Activate Branch Error And Coordinate Promps"), eMessageLevel.Error, inMessageFormat)
+                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Misc Execution Options - Unable to read Activate Branch Error And Coordinate Promps", eMessageLevel.Error, inMessageFormat)
                 Return False
             End If
             If Not ReadDouble(currentContent, 13, ExecutionOptions.ThermalBowingDeltaTemperature, currentContent) Then
-                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage(String.Format("Misc Execution Options - Unable to read Thermal Bowing Delta Temperature"), eMessageLevel.Error, inMessageFormat)
+                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Misc Execution Options - Unable to read Thermal Bowing Delta Temperature", eMessageLevel.Error, inMessageFormat)
                 Return False
             End If
             If Not ReadInteger(currentContent, 13, ExecutionOptions.UseLiberalStressAllowable, currentContent) Then
-                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage(String.Format("Misc Execution Options - Unable to read Use Liberal Stress Allowable"), eMessageLevel.Error, inMessageFormat)
+                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Misc Execution Options - Unable to read Use Liberal Stress Allowable", eMessageLevel.Error, inMessageFormat)
                 Return False
             End If
             If Not ReadInteger(currentContent, 13, ExecutionOptions.UniformLoadInputInGs, currentContent) Then
-                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage(String.Format("Misc Execution Options - Unable to read Uniform Load Input in g's"), eMessageLevel.Error, inMessageFormat)
+                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Misc Execution Options - Unable to read Uniform Load Input in g's", eMessageLevel.Error, inMessageFormat)
                 Return False
             End If
             If Not ReadInteger(currentContent, 13, ExecutionOptions.StressStiffeningDueToPressure, currentContent) Then
-                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage(String.Format("Misc Execution Options - Unable to read Stress Stiffening due to Pressure"), eMessageLevel.Error, inMessageFormat)
+                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Misc Execution Options - Unable to read Stress Stiffening due to Pressure", eMessageLevel.Error, inMessageFormat)
                 Return False
             End If
             If Not ReadDouble(currentContent, 13, ExecutionOptions.AmbientTemperature, currentContent) Then
-                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage(String.Format("Misc Execution Options - Unable to read Ambient Temperature"), eMessageLevel.Error, inMessageFormat)
+                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Misc Execution Options - Unable to read Ambient Temperature", eMessageLevel.Error, inMessageFormat)
                 Return False
             End If
             If Not ReadDouble(currentContent, 13, ExecutionOptions.FRPExpansion, currentContent) Then
-                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage(String.Format("Misc Execution Options - Unable to read FRP Expansion"), eMessageLevel.Error, inMessageFormat)
+                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Misc Execution Options - Unable to read FRP Expansion", eMessageLevel.Error, inMessageFormat)
                 Return False
             End If
             If Not ReadInteger(currentContent, 13, ExecutionOptions.Optimizer, currentContent) Then
-                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage(String.Format("Misc Execution Options - Unable to read Optimizer"), eMessageLevel.Error, inMessageFormat)
+                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Misc Execution Options - Unable to read Optimizer", eMessageLevel.Error, inMessageFormat)
                 Return False
             End If
             If Not ReadInteger(currentContent, 13, ExecutionOptions.NextNodeSelection, currentContent) Then
-                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage(String.Format("Misc Execution Options - Unable to read Next Node Selection"), eMessageLevel.Error, inMessageFormat)
+                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Misc Execution Options - Unable to read Next Node Selection", eMessageLevel.Error, inMessageFormat)
                 Return False
             End If
             If Not ReadInteger(currentContent, 13, ExecutionOptions.FinalOrdering, currentContent) Then
-                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage(String.Format("Misc Execution Options - Unable to read Final Ordering"), eMessageLevel.Error, inMessageFormat)
+                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Misc Execution Options - Unable to read Final Ordering", eMessageLevel.Error, inMessageFormat)
                 Return False
             End If
             If Not ReadInteger(currentContent, 13, ExecutionOptions.CollinsOrdering, currentContent) Then
-                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage(String.Format("Misc Execution Options - Unable to read Collins Ordering"), eMessageLevel.Error, inMessageFormat)
+                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Misc Execution Options - Unable to read Collins Ordering", eMessageLevel.Error, inMessageFormat)
                 Return False
             End If
             If Not ReadInteger(currentContent, 13, ExecutionOptions.DegreeDetermination, currentContent) Then
-                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage(String.Format("Misc Execution Options - Unable to read Degree Determination"), eMessageLevel.Error, inMessageFormat)
+                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Misc Execution Options - Unable to read Degree Determination", eMessageLevel.Error, inMessageFormat)
                 Return False
             End If
             If Not ReadInteger(currentContent, 13, ExecutionOptions.UserControl, currentContent) Then
-                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage(String.Format("Misc Execution Options - Unable to read User Control"), eMessageLevel.Error, inMessageFormat)
+                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Misc Execution Options - Unable to read User Control", eMessageLevel.Error, inMessageFormat)
                 Return False
             End If
             If Not ReadDouble(currentContent, 13, ExecutionOptions.FRPShearRatio, currentContent) Then
-                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage(String.Format("Misc Execution Options - Unable to read FRP Shear Ratio"), eMessageLevel.Error, inMessageFormat)
+                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Misc Execution Options - Unable to read FRP Shear Ratio", eMessageLevel.Error, inMessageFormat)
                 Return False
             End If
             If Not ReadInteger(currentContent, 13, ExecutionOptions.LaminateType, currentContent) Then
-                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage(String.Format("Misc Execution Options - Unable to read Laminate Type"), eMessageLevel.Error, inMessageFormat)
+                If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Misc Execution Options - Unable to read Laminate Type", eMessageLevel.Error, inMessageFormat)
                 Return False
             End If
 
