@@ -245,7 +245,6 @@ Public Class cC2Model
 			For i As Integer = 0 To Nodes.Count - 1
 				For j As Integer = 0 To inLinkedNodeGroup.Nodes.Count - 1
 					If Nodes(i).NodeNumber = inLinkedNodeGroup.Nodes(j).NodeNumber Then
-						Dim LinkNodeNumber As Integer = Nodes(i).NodeNumber
 						dblLocX = inLinkedNodeGroup.Nodes(j).X
 						dblLocY = inLinkedNodeGroup.Nodes(j).Y
 						dblLocZ = inLinkedNodeGroup.Nodes(j).Z
@@ -1910,7 +1909,6 @@ Public Class cC2Model
 
 		''Add Nodes from "From"
 		Dim AddedNodeList As New List(Of Integer)
-		AddedNodeList.Clear()
 
 		For i As Integer = 0 To m_HeaderBlock_Elements.Elements.Count - 1
 			If ShouldPipeBeDisplayedBasedOnImportStatus(i) = True Then

@@ -66,8 +66,6 @@ Friend Class cHelper
 
 
         ' setup the formatter so that we basically ignore the actual decimal separator used in the string
-        Dim tFormatSpecifier As New System.Globalization.NumberFormatInfo()
-        Dim tNumberFormatUS As System.Globalization.NumberFormatInfo = m_CultureEnUS.NumberFormat
 
         ' Use the Integer.TryParse function with a formatter forcing the "." format
         ' Return true or false based on the outcome of the Try-Parse.

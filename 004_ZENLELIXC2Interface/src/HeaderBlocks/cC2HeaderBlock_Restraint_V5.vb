@@ -22,8 +22,6 @@ Public Class cC2HeaderBlock_Restraint_V5
     Friend Overrides Function ParseHeaderBlockContents(Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
         'pull out each restraint in turn
 
-        ParseHeaderBlockContents = False
-
         'first try to read restraint data based on fixed width format
         ParseHeaderBlockContents = ParseHeaderBlockContents_FixedWidth(inGraphicalLoggingEnabled, inMessageFormat)
         If Not ParseHeaderBlockContents Then

@@ -34,11 +34,10 @@ Namespace HeaderBlocks
         ''' is skipped when inGraphicalLoggingEnabled is False.
         ''' </summary>
         Friend Overrides Function ParseHeaderBlockContents(Optional ByVal inGraphicalLoggingEnabled As Boolean = True, Optional ByVal inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
-            Dim bParsedSuccessfully As Boolean = False
             ' The fallback runs only on failure. Fields already written by the fixed-width attempt
             ' stay in UnitsData until the fallback overwrites them. If both attempts fail,
             ' UnitsData is left holding a mix from the two.
-            bParsedSuccessfully = ParseHeaderBlockContents_FixedWidth(inGraphicalLoggingEnabled, inMessageFormat)
+            Dim bParsedSuccessfully As Boolean = ParseHeaderBlockContents_FixedWidth(inGraphicalLoggingEnabled, inMessageFormat)
             If bParsedSuccessfully = False Then
                 If inGraphicalLoggingEnabled Then
                     ' This is Informational, not Severe. Falling back is an expected path, and the
