@@ -208,9 +208,9 @@ Public Class cC2Model
 
 			' Back-calculates the first node's position so that the anchor lands on its given
 			' coordinate.
-			Dim I0A As Double = RefX - deltaZenlelixPlant_X
-			Dim I0B As Double = RefY - deltaZenlelixPlant_Y
-			Dim I0C As Double = RefZ - deltaZenlelixPlant_Z
+			Dim CurrentX As Double = RefX - deltaZenlelixPlant_X
+			Dim CurrentY As Double = RefY - deltaZenlelixPlant_Y
+			Dim CurrentZ As Double = RefZ - deltaZenlelixPlant_Z
 
 
 			''Stage 2:  Calculate Final Coordinates of All Nodes in a NodeGroup
@@ -218,14 +218,14 @@ Public Class cC2Model
 				' Node i is reached by adding the offset of node i - 1, because an offset belongs
 				' to the node where its element starts.
 				If (i > 0) Then
-					I0A = I0A + Nodes(i - 1).dX
-					I0B = I0B + Nodes(i - 1).dY
-					I0C = I0C + Nodes(i - 1).dZ
+					CurrentX = CurrentX + Nodes(i - 1).dX
+					CurrentY = CurrentY + Nodes(i - 1).dY
+					CurrentZ = CurrentZ + Nodes(i - 1).dZ
 				End If
 
-				Nodes(i).X = I0A
-				Nodes(i).Y = I0B
-				Nodes(i).Z = I0C
+				Nodes(i).X = CurrentX
+				Nodes(i).Y = CurrentY
+				Nodes(i).Z = CurrentZ
 			Next
 
 		End Sub
@@ -272,39 +272,39 @@ Public Class cC2Model
 			Next
 
 			'2b. Find Reference Location of a NodeGroup
-			Dim I0A As Double = dblLocX - deltaZenlelixPlant_X
-			Dim I0B As Double = dblLocY - deltaZenlelixPlant_Y
-			Dim I0C As Double = dblLocZ - deltaZenlelixPlant_Z
+			Dim CurrentX As Double = dblLocX - deltaZenlelixPlant_X
+			Dim CurrentY As Double = dblLocY - deltaZenlelixPlant_Y
+			Dim CurrentZ As Double = dblLocZ - deltaZenlelixPlant_Z
 
 			'2c. Populate Final Coordinates of all of the nodes in a node group
 			For i As Integer = 0 To Nodes.Count - 1
-				Nodes(i).X = I0A
-				Nodes(i).Y = I0B
-				Nodes(i).Z = I0C
+				Nodes(i).X = CurrentX
+				Nodes(i).Y = CurrentY
+				Nodes(i).Z = CurrentZ
 
-				I0A += Nodes(i).dX
-				I0B += Nodes(i).dY
-				I0C += Nodes(i).dZ
+				CurrentX += Nodes(i).dX
+				CurrentY += Nodes(i).dY
+				CurrentZ += Nodes(i).dZ
 			Next
 
 		End Sub
 
 		Friend Sub CalculateJointCoordinates(inOffsetX As Double, inOffsetY As Double, inOffsetZ As Double)
 
-			Dim I0A As Double = inOffsetX
-			Dim I0B As Double = inOffsetY
-			Dim I0C As Double = inOffsetZ
+			Dim CurrentX As Double = inOffsetX
+			Dim CurrentY As Double = inOffsetY
+			Dim CurrentZ As Double = inOffsetZ
 
 			For i As Integer = 0 To Nodes.Count - 1
 				If i > 0 Then
-					I0A = inOffsetX + Nodes(i).dX
-					I0B = inOffsetY + Nodes(i).dY
-					I0C = inOffsetZ + Nodes(i).dZ
+					CurrentX = inOffsetX + Nodes(i).dX
+					CurrentY = inOffsetY + Nodes(i).dY
+					CurrentZ = inOffsetZ + Nodes(i).dZ
 				End If
 
-				Nodes(i).X = I0A
-				Nodes(i).Y = I0B
-				Nodes(i).Z = I0C
+				Nodes(i).X = CurrentX
+				Nodes(i).Y = CurrentY
+				Nodes(i).Z = CurrentZ
 
 			Next
 
@@ -1271,7 +1271,7 @@ Public Class cC2Model
 	''' turns that into a False result.
 	''' </summary>
 	Protected Shared Function GetHeaderBlockContents(inFileContents As String) As Dictionary(Of String, cHeaderBlockGenerationData)
-		Dim StringToReturn As New Dictionary(Of String, cHeaderBlockGenerationData)
+		Dim BlockContents As New Dictionary(Of String, cHeaderBlockGenerationData)
 
 		cLogManager.LogManager.AddMessage("Read CII File", eMessageLevel.BasicMessage, m_HeaderFont)
 
@@ -1319,7 +1319,7 @@ Public Class cC2Model
 
 				If FlagFirstHeaderBlockFound = True Then
 					''Initialize HeaderBlocks and read header block data
-					StringToReturn.Add(HeaderBlockTitle, New cHeaderBlockGenerationData(HeaderBlockLines, HeaderBlockLinesList))
+					BlockContents.Add(HeaderBlockTitle, New cHeaderBlockGenerationData(HeaderBlockLines, HeaderBlockLinesList))
 
 					''Prepare for processing of a new Header Block
 					FlagFirstHeaderBlockFound = True
@@ -1358,13 +1358,13 @@ Public Class cC2Model
 		' The last block has no following header to trigger its save, so it is added here.
 		If HeaderBlockTitle <> "" Then
 			''NOTE:  This adds the last, unprocessed header block
-			StringToReturn.Add(HeaderBlockTitle, New cHeaderBlockGenerationData(HeaderBlockLines, HeaderBlockLinesList))
+			BlockContents.Add(HeaderBlockTitle, New cHeaderBlockGenerationData(HeaderBlockLines, HeaderBlockLinesList))
 		End If
 
 		cLogManager.LogManager.AddMessage("Success", eMessageLevel.Info, m_MessageFont)
 		cLogManager.LogManager.AddBlank()
 
-		Return StringToReturn
+		Return BlockContents
 
 	End Function
 

@@ -66,337 +66,337 @@ Namespace HeaderBlocks
         Private Function ParseElementContents(ByVal inStartingString As String, ByRef outRemainingString As String,
                                               Optional ByVal inGraphicalLoggingEnabled As Boolean = True,
                                               Optional ByVal inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
-            Dim t1 As String = inStartingString
+            Dim tWorkingString As String = inStartingString
             ' This is taken before the new record is added, so it is the zero-based index of the
             ' flange being read, and the first flange is logged as "Flange 0". ToHTML numbers rows
             ' from 1, so the flange logged as "Flange 2" appears there as id(3).
             Dim tNum As Integer = Flanges.Count
             Dim tFlange As New sC2Flange
 
-            ' Fields are read strictly in file order. Each call reads from t1 and writes what is
-            ' left back into t1, so moving or removing a call shifts every later field onto the
+            ' Fields are read strictly in file order. Each call reads from tWorkingString and writes what is
+            ' left back into tWorkingString, so moving or removing a call shifts every later field onto the
             ' wrong columns. Every numeric field is given a width of 13 and only the class name
             ' uses 40. If each read consumes exactly its width, one flange record spans 62 × 13 +
             ' 40 = 846 characters: 2 integers and 12 doubles before the class name, then 48 curve
             ' points. The first field that fails ends the record with a message naming it, and
             ' later fields are not tried.
-            If ReadInteger(t1, 13, tFlange.FromTo, t1) = False Then
+            If ReadInteger(tWorkingString, 13, tFlange.FromTo, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read From/To", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadInteger(t1, 13, tFlange.Method, t1) = False Then
+            If ReadInteger(tWorkingString, 13, tFlange.Method, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Method", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.GasketDiameter_BoltCircleDiameter, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.GasketDiameter_BoltCircleDiameter, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Gasket or Bolt Circle Diameter", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.BoltArea, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.BoltArea, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Bolt Area", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.SYC, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.SYC, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read SYC", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.SY1, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.SY1, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read SY1", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.SY2, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.SY2, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read SY2", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.SY3, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.SY3, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read SY3", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.SY4, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.SY4, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read SY4", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.SY5, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.SY5, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read SY5", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.SY6, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.SY6, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read SY6", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.SY7, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.SY7, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read SY7", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.SY8, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.SY8, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read SY8", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.SY9, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.SY9, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read SY9", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
             ' The class name is the only text field and is 40 wide rather than 13. It sits between
             ' SY9 and the first rating-curve temperature, so every curve column starts after it.
-            If ReadString(t1, 40, tFlange.ClassName, t1) = False Then
+            If ReadString(tWorkingString, 40, tFlange.ClassName, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Class Name", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
             ' All 24 rating-curve temperatures are read before any pressure, so the file holds
             ' them as two separate runs of 24, not as alternating pairs.
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Temp_1, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Temp_1, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Temp - 1", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Temp_2, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Temp_2, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Temp - 2", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Temp_3, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Temp_3, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Temp - 3", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Temp_4, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Temp_4, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Temp - 4", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Temp_5, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Temp_5, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Temp - 5", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Temp_6, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Temp_6, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Temp - 6", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Temp_7, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Temp_7, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Temp - 7", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Temp_8, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Temp_8, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Temp - 8", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Temp_9, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Temp_9, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Temp - 9", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Temp_10, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Temp_10, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Temp - 10", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Temp_11, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Temp_11, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Temp - 11", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Temp_12, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Temp_12, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Temp - 12", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Temp_13, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Temp_13, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Temp - 13", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Temp_14, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Temp_14, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Temp - 14", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Temp_15, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Temp_15, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Temp - 15", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Temp_16, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Temp_16, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Temp - 16", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Temp_17, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Temp_17, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Temp - 17", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Temp_18, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Temp_18, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Temp - 18", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Temp_19, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Temp_19, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Temp - 19", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Temp_20, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Temp_20, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Temp - 20", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Temp_21, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Temp_21, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Temp - 21", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Temp_22, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Temp_22, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Temp - 22", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Temp_23, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Temp_23, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Temp - 23", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Temp_24, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Temp_24, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Temp - 24", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
             ' The 24 pressures follow the last temperature directly. Their number and order must
             ' match the 24 pressure columns written by ToHTML.
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Press_1, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Press_1, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Pressure - 1", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Press_2, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Press_2, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Pressure - 2", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Press_3, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Press_3, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Pressure - 3", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Press_4, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Press_4, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Pressure - 4", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Press_5, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Press_5, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Pressure - 5", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Press_6, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Press_6, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Pressure - 6", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Press_7, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Press_7, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Pressure - 7", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Press_8, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Press_8, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Pressure - 8", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Press_9, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Press_9, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Pressure - 9", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Press_10, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Press_10, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Pressure - 10", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Press_11, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Press_11, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Pressure - 11", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Press_12, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Press_12, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Pressure - 12", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Press_13, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Press_13, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Pressure - 13", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Press_14, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Press_14, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Pressure - 14", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Press_15, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Press_15, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Pressure - 15", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Press_16, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Press_16, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Pressure - 16", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Press_17, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Press_17, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Pressure - 17", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Press_18, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Press_18, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Pressure - 18", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Press_19, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Press_19, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Pressure - 19", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Press_20, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Press_20, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Pressure - 20", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Press_21, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Press_21, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Pressure - 21", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Press_22, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Press_22, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Pressure - 22", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Press_23, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Press_23, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Pressure - 23", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
 
-            If ReadDouble(t1, 13, tFlange.RatingCurve_Press_24, t1) = False Then
+            If ReadDouble(tWorkingString, 13, tFlange.RatingCurve_Press_24, tWorkingString) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage($"Flange {tNum} - Unable to read Rating Curve - Pressure - 24", eMessageLevel.ErrorMsg, inMessageFormat)
                 Return False
             End If
@@ -407,7 +407,7 @@ Namespace HeaderBlocks
 
             ' The remainder is handed back only on success. On any earlier return the caller's
             ' string is left as it was.
-            outRemainingString = t1
+            outRemainingString = tWorkingString
 
             Return True
 

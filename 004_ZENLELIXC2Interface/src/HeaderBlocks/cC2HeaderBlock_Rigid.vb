@@ -47,7 +47,7 @@ Friend Class cC2HeaderBlock_Rigid_V5
 
         ' Holds the second field that is present from BBv27 on. It is read so the remaining string
         ' stays aligned, and it is not stored in sC2Rigid.
-        Dim l2 As Double
+        Dim lSecondValue As Double
 
         If Not ReadDouble(lRemainingString, 13, lCurrentElement.Weight, lRemainingString) Then
             ' Rigid element messages number elements from 1.
@@ -58,7 +58,7 @@ Friend Class cC2HeaderBlock_Rigid_V5
         ' This comparison assumes eC2FileVersionMinor values increase with file version. Each
         ' record is 13 characters before BBv27 and 26 characters from BBv27 on.
         If m_VersionMinor >= Factory.cC2ModelFactory.eC2FileVersionMinor.BBv27 Then
-            If Not ReadDouble(lRemainingString, 13, l2, lRemainingString) Then
+            If Not ReadDouble(lRemainingString, 13, lSecondValue, lRemainingString) Then
                 If inGraphicalLoggingEnabled Then PropGrid.Logger.cLogManager.LogManager.AddMessage(String.Format("Rigid Element {0} - Unable to read Rigid Element value 2 (not documented in the documentation)", lCurrentIndex + 1), PropGrid.Logger.eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If

@@ -61,7 +61,7 @@ Namespace HeaderBlocks
         End Function
 
         ''' <summary>
-        ''' Reads the block as one run of fixed-width fields. sPipeData is both the source and the
+        ''' Reads the block as one run of fixed-width fields. sUnitsData is both the source and the
         ''' output of every read, so the reads must stay in file order. Inserting, removing or
         ''' reordering a read shifts every field after it. The first failing field returns False at
         ''' once, and the later fields keep whatever values they held before.
@@ -69,10 +69,10 @@ Namespace HeaderBlocks
         Private Function ParseHeaderBlockContents_FixedWidth(Optional ByVal inGraphicalLoggingEnabled As Boolean = True, Optional ByVal inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
             ' Works on a local copy, so m_HeaderContents itself stays intact for the whitespace
             ' fallback.
-            Dim sPipeData As String = m_HeaderContents
+            Dim sUnitsData As String = m_HeaderContents
 
             ' Length conversion factor (I12)
-            If ReadDouble(sPipeData, 13, UnitsData.Conversion_Length, sPipeData) = False Then
+            If ReadDouble(sUnitsData, 13, UnitsData.Conversion_Length, sUnitsData) = False Then
                 ' Each factor is read 13 characters wide. The 22 factor fields take 22 × 13 = 286
                 ' characters before the first label.
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Length Conversion Factor", eMessageLevel.Severe, inMessageFormat)
@@ -80,37 +80,37 @@ Namespace HeaderBlocks
             End If
 
             ' Force conversion factor (I12)
-            If ReadDouble(sPipeData, 13, UnitsData.Conversion_Force, sPipeData) = False Then
+            If ReadDouble(sUnitsData, 13, UnitsData.Conversion_Force, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Force Conversion Factor", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Masss conversion factor (I12)
-            If ReadDouble(sPipeData, 13, UnitsData.Conversion_Mass, sPipeData) = False Then
+            If ReadDouble(sUnitsData, 13, UnitsData.Conversion_Mass, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Mass Conversion Factor", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Moment input conversion factor (I12)
-            If ReadDouble(sPipeData, 13, UnitsData.Conversion_MomentInput, sPipeData) = False Then
+            If ReadDouble(sUnitsData, 13, UnitsData.Conversion_MomentInput, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Moment Input Conversion Factor", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Moment output conversion factor (I12)
-            If ReadDouble(sPipeData, 13, UnitsData.Conversion_MomentOutput, sPipeData) = False Then
+            If ReadDouble(sUnitsData, 13, UnitsData.Conversion_MomentOutput, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Moment Output Conversion Factor", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Stress conversion factor (I12)
-            If ReadDouble(sPipeData, 13, UnitsData.Conversion_Stress, sPipeData) = False Then
+            If ReadDouble(sUnitsData, 13, UnitsData.Conversion_Stress, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Stress Conversion Factor", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Temperature conversion factor (I12)
-            If ReadDouble(sPipeData, 13, UnitsData.Conversion_Temperature, sPipeData) = False Then
+            If ReadDouble(sUnitsData, 13, UnitsData.Conversion_Temperature, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Temperature Conversion Factor", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
@@ -119,7 +119,7 @@ Namespace HeaderBlocks
             Dim sTemperatureOffset As String = ""
             ' The temperature offset is read as text, not with ReadDouble. Only a failure to take
             ' the 13 characters fails the block here; the text itself may be unparseable.
-            If ReadString(sPipeData, 13, sTemperatureOffset, sPipeData) = False Then
+            If ReadString(sUnitsData, 13, sTemperatureOffset, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Filler Value 8", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
@@ -132,229 +132,229 @@ Namespace HeaderBlocks
 
 
             ' Pressure conversion factor (I12)
-            If ReadDouble(sPipeData, 13, UnitsData.Conversion_Pressure, sPipeData) = False Then
+            If ReadDouble(sUnitsData, 13, UnitsData.Conversion_Pressure, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Pressure Conversion Factor", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Youngs modulus conversion factor (I12)
-            If ReadDouble(sPipeData, 13, UnitsData.Conversion_YoungsModulus, sPipeData) = False Then
+            If ReadDouble(sUnitsData, 13, UnitsData.Conversion_YoungsModulus, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Young's Modulus Conversion Factor", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Pipe Density conversion factor (I12)
-            If ReadDouble(sPipeData, 13, UnitsData.Conversion_PipeDensity, sPipeData) = False Then
+            If ReadDouble(sUnitsData, 13, UnitsData.Conversion_PipeDensity, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Pipe Density Conversion Factor", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Insulation Density conversion factor (I12)
-            If ReadDouble(sPipeData, 13, UnitsData.Conversion_InsulationDensity, sPipeData) = False Then
+            If ReadDouble(sUnitsData, 13, UnitsData.Conversion_InsulationDensity, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Insulation Density Conversion Factor", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Fluid Density conversion factor (I12)
-            If ReadDouble(sPipeData, 13, UnitsData.Conversion_FluidDensity, sPipeData) = False Then
+            If ReadDouble(sUnitsData, 13, UnitsData.Conversion_FluidDensity, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Fluid Density Conversion Factor", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Translational Stiff conversion factor (I12)
-            If ReadDouble(sPipeData, 13, UnitsData.Conversion_TranslationalStiffness, sPipeData) = False Then
+            If ReadDouble(sUnitsData, 13, UnitsData.Conversion_TranslationalStiffness, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Translational Stiffness Conversion Factor", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Rotational Stiff conversion factor (I12)
-            If ReadDouble(sPipeData, 13, UnitsData.Conversion_RotationalStiffness, sPipeData) = False Then
+            If ReadDouble(sUnitsData, 13, UnitsData.Conversion_RotationalStiffness, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Rotational Stiffness Conversion Factor", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Uniform Load conversion factor (I12)
-            If ReadDouble(sPipeData, 13, UnitsData.Conversion_UniformLoad, sPipeData) = False Then
+            If ReadDouble(sUnitsData, 13, UnitsData.Conversion_UniformLoad, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Uniform Load Conversion Factor", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' G Load conversion factor (I12)
-            If ReadDouble(sPipeData, 13, UnitsData.Conversion_GLoad, sPipeData) = False Then
+            If ReadDouble(sUnitsData, 13, UnitsData.Conversion_GLoad, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read G Load Load Conversion Factor", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Wind Load conversion factor (I12)
-            If ReadDouble(sPipeData, 13, UnitsData.Conversion_WindLoad, sPipeData) = False Then
+            If ReadDouble(sUnitsData, 13, UnitsData.Conversion_WindLoad, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Wind Load Conversion Factor", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Elevation conversion factor (I12)
-            If ReadDouble(sPipeData, 13, UnitsData.Conversion_Elevation, sPipeData) = False Then
+            If ReadDouble(sUnitsData, 13, UnitsData.Conversion_Elevation, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Elevation Conversion Factor", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Compound Length conversion factor (I12)
-            If ReadDouble(sPipeData, 13, UnitsData.Conversion_CompoundLength, sPipeData) = False Then
+            If ReadDouble(sUnitsData, 13, UnitsData.Conversion_CompoundLength, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Compound Length Conversion Factor", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Diameter conversion factor (I12)
-            If ReadDouble(sPipeData, 13, UnitsData.Conversion_Diameter, sPipeData) = False Then
+            If ReadDouble(sUnitsData, 13, UnitsData.Conversion_Diameter, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Diameter Conversion Factor", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Wall Thickness conversion factor (I12)
-            If ReadDouble(sPipeData, 13, UnitsData.Conversion_WallThickness, sPipeData) = False Then
+            If ReadDouble(sUnitsData, 13, UnitsData.Conversion_WallThickness, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Wall Thickness Conversion Factor", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Units Name Label (A15)
-            If ReadString(sPipeData, 15, UnitsData.Label_UnitsName, sPipeData) = False Then
+            If ReadString(sUnitsData, 15, UnitsData.Label_UnitsName, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Units Name Label", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Nominal Diameters Allowed Label (A3)
-            If ReadString(sPipeData, 3, UnitsData.Label_NominalDiametersAllowed, sPipeData) = False Then
+            If ReadString(sUnitsData, 3, UnitsData.Label_NominalDiametersAllowed, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Nominal Diameters Allowed Label", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Length Label (A3)
-            If ReadString(sPipeData, 3, UnitsData.Label_Length, sPipeData) = False Then
+            If ReadString(sUnitsData, 3, UnitsData.Label_Length, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Length Label", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Force Label (A3)
-            If ReadString(sPipeData, 3, UnitsData.Label_Force, sPipeData) = False Then
+            If ReadString(sUnitsData, 3, UnitsData.Label_Force, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Force Label", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Mass (A3)
-            If ReadString(sPipeData, 3, UnitsData.Label_Mass, sPipeData) = False Then
+            If ReadString(sUnitsData, 3, UnitsData.Label_Mass, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Mass Label", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Moment Input Label (A6)
-            If ReadString(sPipeData, 6, UnitsData.Label_MomentInput, sPipeData) = False Then
+            If ReadString(sUnitsData, 6, UnitsData.Label_MomentInput, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Moment Input Label", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Moment Output Label (A6)
-            If ReadString(sPipeData, 6, UnitsData.Label_MomentOutput, sPipeData) = False Then
+            If ReadString(sUnitsData, 6, UnitsData.Label_MomentOutput, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Moment Output Label", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Stress Label (A10)
-            If ReadString(sPipeData, 10, UnitsData.Label_Stress, sPipeData) = False Then
+            If ReadString(sUnitsData, 10, UnitsData.Label_Stress, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Stress Label", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Temperature Label
-            If ReadString(sPipeData, 1, UnitsData.Label_Temperature, sPipeData) = False Then
+            If ReadString(sUnitsData, 1, UnitsData.Label_Temperature, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Temperature Label", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             'FillerLabel8 (A1)
-            If ReadString(sPipeData, 1, UnitsData.Label_TemperatureOffset, sPipeData) = False Then
+            If ReadString(sUnitsData, 1, UnitsData.Label_TemperatureOffset, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Filler Label 8", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Pressure Label (A10)
-            If ReadString(sPipeData, 10, UnitsData.Label_Pressure, sPipeData) = False Then
+            If ReadString(sUnitsData, 10, UnitsData.Label_Pressure, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Pressure Label", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Young's Modulus Label (A10)
-            If ReadString(sPipeData, 10, UnitsData.Label_YoungsModulus, sPipeData) = False Then
+            If ReadString(sUnitsData, 10, UnitsData.Label_YoungsModulus, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Young's Modulus Label", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Pipe Density Label (A10)
-            If ReadString(sPipeData, 10, UnitsData.Label_PipeDensity, sPipeData) = False Then
+            If ReadString(sUnitsData, 10, UnitsData.Label_PipeDensity, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Pipe Density Label", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Insulation Density Label (A10)
-            If ReadString(sPipeData, 10, UnitsData.Label_InsulationDensity, sPipeData) = False Then
+            If ReadString(sUnitsData, 10, UnitsData.Label_InsulationDensity, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Insulation Density Label", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Fluid Density Label (A10)
-            If ReadString(sPipeData, 10, UnitsData.Label_FluidDensity, sPipeData) = False Then
+            If ReadString(sUnitsData, 10, UnitsData.Label_FluidDensity, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Fluid Density Label", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Translational Stiffness Label (A7)
-            If ReadString(sPipeData, 7, UnitsData.Label_TranslationalStiffness, sPipeData) = False Then
+            If ReadString(sUnitsData, 7, UnitsData.Label_TranslationalStiffness, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Translational Stiffness Label", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Rotational Stiffness Label (A10)
-            If ReadString(sPipeData, 10, UnitsData.Label_RotationalStiffness, sPipeData) = False Then
+            If ReadString(sUnitsData, 10, UnitsData.Label_RotationalStiffness, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Rotational Stiffness Label", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Uniform Load Label (A7)
-            If ReadString(sPipeData, 7, UnitsData.Label_UniformLoad, sPipeData) = False Then
+            If ReadString(sUnitsData, 7, UnitsData.Label_UniformLoad, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Uniform Load Label", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' G Load Label (A3)
-            If ReadString(sPipeData, 3, UnitsData.Label_GLoad, sPipeData) = False Then
+            If ReadString(sUnitsData, 3, UnitsData.Label_GLoad, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Gravitational Load Label", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Wind Load Label (A10)
-            If ReadString(sPipeData, 10, UnitsData.Label_WindLoad, sPipeData) = False Then
+            If ReadString(sUnitsData, 10, UnitsData.Label_WindLoad, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Wind Load Label", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Elevation  Label (A3)
-            If ReadString(sPipeData, 3, UnitsData.Label_Elevation, sPipeData) = False Then
+            If ReadString(sUnitsData, 3, UnitsData.Label_Elevation, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Elevation Label", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Compound Length Label (A3)
-            If ReadString(sPipeData, 3, UnitsData.Label_CompoundLength, sPipeData) = False Then
+            If ReadString(sUnitsData, 3, UnitsData.Label_CompoundLength, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Compound Length Label", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Diameter Label (A3)
-            If ReadString(sPipeData, 3, UnitsData.Label_Diameter, sPipeData) = False Then
+            If ReadString(sUnitsData, 3, UnitsData.Label_Diameter, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Diameter Label", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
 
             ' Wall Thickness Label (A3)
-            If ReadString(sPipeData, 3, UnitsData.Label_WallThickness, sPipeData) = False Then
+            If ReadString(sUnitsData, 3, UnitsData.Label_WallThickness, sUnitsData) = False Then
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage("Unable to read Wall Thickness Label", eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If

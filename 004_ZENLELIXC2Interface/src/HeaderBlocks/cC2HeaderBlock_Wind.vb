@@ -82,44 +82,44 @@ Namespace HeaderBlocks
 
             ' Zero-based index of the entry being parsed, used only in log messages. The first
             ' entry is reported as Wind 0.
-            Dim tInteger As Integer = Me.WindLoads.Count
+            Dim tWindIndex As Integer = Me.WindLoads.Count
             ' The entry is added only after all six fields are read, so a partly read entry never
             ' reaches WindLoads.
             Dim tNewLoad As New sC2Wind
 
             ' Entry Type
             If (Not (ReadInteger(tWorkingString, 13, tNewLoad.EntryType, tWorkingString))) Then
-                If (inGraphicalLoggingEnabled) Then cLogManager.LogManager.AddMessage(String.Format("Wind {0} - Unable to read Entry Type", tInteger), eMessageLevel.Major, inMessageFormat)
+                If (inGraphicalLoggingEnabled) Then cLogManager.LogManager.AddMessage(String.Format("Wind {0} - Unable to read Entry Type", tWindIndex), eMessageLevel.Major, inMessageFormat)
                 Return False
             End If
 
             ' Wind Shape Factor / Wave Drag Coefficient
             If (Not (ReadDouble(tWorkingString, 13, tNewLoad.WindShapeFactor_WaveDragCoeff, tWorkingString))) Then
-                If (inGraphicalLoggingEnabled) Then cLogManager.LogManager.AddMessage(String.Format("Wind {0} - Unable to read Wind Shape Factor / Wave Drag Coefficient", tInteger), eMessageLevel.Major, inMessageFormat)
+                If (inGraphicalLoggingEnabled) Then cLogManager.LogManager.AddMessage(String.Format("Wind {0} - Unable to read Wind Shape Factor / Wave Drag Coefficient", tWindIndex), eMessageLevel.Major, inMessageFormat)
                 Return False
             End If
 
             ' Wave Added Mass Coefficient
             If (Not (ReadDouble(tWorkingString, 13, tNewLoad.WaveAddedMassCoeff, tWorkingString))) Then
-                If (inGraphicalLoggingEnabled) Then cLogManager.LogManager.AddMessage(String.Format("Wind {0} - Unable to read Wave Added Mass Coefficient", tInteger), eMessageLevel.Major, inMessageFormat)
+                If (inGraphicalLoggingEnabled) Then cLogManager.LogManager.AddMessage(String.Format("Wind {0} - Unable to read Wave Added Mass Coefficient", tWindIndex), eMessageLevel.Major, inMessageFormat)
                 Return False
             End If
 
             ' Wave Lift Coefficient
             If (Not (ReadDouble(tWorkingString, 13, tNewLoad.WaveLiftCoeff, tWorkingString))) Then
-                If (inGraphicalLoggingEnabled) Then cLogManager.LogManager.AddMessage(String.Format("Wind {0} - Unable to read Wave Lift Coefficient", tInteger), eMessageLevel.Major, inMessageFormat)
+                If (inGraphicalLoggingEnabled) Then cLogManager.LogManager.AddMessage(String.Format("Wind {0} - Unable to read Wave Lift Coefficient", tWindIndex), eMessageLevel.Major, inMessageFormat)
                 Return False
             End If
 
             ' Wave Marine Growth
             If (Not (ReadDouble(tWorkingString, 13, tNewLoad.WaveMarineGrowth, tWorkingString))) Then
-                If (inGraphicalLoggingEnabled) Then cLogManager.LogManager.AddMessage(String.Format("Wind {0} - Unable to read Wave Marine Growth", tInteger), eMessageLevel.Major, inMessageFormat)
+                If (inGraphicalLoggingEnabled) Then cLogManager.LogManager.AddMessage(String.Format("Wind {0} - Unable to read Wave Marine Growth", tWindIndex), eMessageLevel.Major, inMessageFormat)
                 Return False
             End If
 
             ' Wave Growth Density
             If (Not (ReadDouble(tWorkingString, 13, tNewLoad.WaveGrowthDensity, tWorkingString))) Then
-                If (inGraphicalLoggingEnabled) Then cLogManager.LogManager.AddMessage(String.Format("Wind {0} - Unable to read Wave Growth Density", tInteger), eMessageLevel.Major, inMessageFormat)
+                If (inGraphicalLoggingEnabled) Then cLogManager.LogManager.AddMessage(String.Format("Wind {0} - Unable to read Wave Growth Density", tWindIndex), eMessageLevel.Major, inMessageFormat)
                 Return False
             End If
 
