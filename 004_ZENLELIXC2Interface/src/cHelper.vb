@@ -66,7 +66,6 @@ Friend Class cHelper
 
 
         ' setup the formatter so that we basically ignore the actual decimal separator used in the string
-
         ' Use the Integer.TryParse function with a formatter forcing the "." format
         ' Return true or false based on the outcome of the Try-Parse.
         If Integer.TryParse(inString.Replace(",", m_NumberFormatEnUS.NumberDecimalSeparator), System.Globalization.NumberStyles.Any, m_NumberFormatEnUS, outValue) Then
