@@ -256,7 +256,7 @@ Partial Public Class fC2Model_Converted
 
         ' Only mesh hits carry the VisualHit tested below; any other kind of hit result ends the
         ' handler.
-        If hr.GetType IsNot GetType(RayMeshGeometry3DHitTestResult) Then Return
+        If hr Is Nothing OrElse hr.GetType IsNot GetType(RayMeshGeometry3DHitTestResult) Then Return
         ' The checks below compare exact runtime types. An instance of a subclass of these
         ' graphics classes would match none of them, and the click would do nothing.
         rhr = DirectCast(hr, RayMeshGeometry3DHitTestResult)
