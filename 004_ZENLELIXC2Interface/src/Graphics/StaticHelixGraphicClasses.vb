@@ -51,11 +51,11 @@ Public Class Graphics_Pipe
         NodeBIndex = C2Model.HeaderBlock_Elements.Elements(C2ModelElementIndex).NodeToNumber
         DrawPipe = C2Model.ShouldPipeBeDisplayedBasedOnImportStatus(C2ModelElementIndex)
 
-        ' Sketch uses the multiplier itself as the radius for every pipe. Extruded scales it by
+        ' Line uses the multiplier itself as the radius for every pipe. Extruded scales it by
         ' half the outside diameter, so multiplier 1.5 and Pipe_OD 10 give 7.5. Any other view
         ' type leaves the radius at 0.
         Select Case C2Model.GraphicsOptions.ViewType
-            Case = cGraphicsOptions.eViewType.Sketch
+            Case = cGraphicsOptions.eViewType.Line
                 PipeRadius = C2Model.GraphicsOptions.PipeRadiusMultiplier
 
             Case = cGraphicsOptions.eViewType.Extruded

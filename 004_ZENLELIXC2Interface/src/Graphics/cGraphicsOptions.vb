@@ -17,7 +17,6 @@ Namespace Graphics
         Enum eViewType
             Line
             Extruded
-            Sketch
         End Enum
 
         ''' <summary>
