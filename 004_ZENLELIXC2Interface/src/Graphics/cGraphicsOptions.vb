@@ -172,6 +172,8 @@ Namespace Graphics
             ' ViewType and ObjectImportStatus are not set here, so they start at Line and All, the
             ' first members of their enums.
             SetDefaultColors()
+            PipeRadiusMultiplier = PipeRadiusMultiplierDefault
+            NodeRadiusMultiplier = NodeRadiusMultiplierDefault
             Pipes_Visible = True
             Nodes_Visible = True
             Pipe_Labels_Visible = False
