@@ -67,10 +67,8 @@ Namespace HeaderBlocks
                                               Optional ByVal inGraphicalLoggingEnabled As Boolean = True,
                                               Optional ByVal inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
             Dim tWorkingString As String = inStartingString
-            ' This is taken before the new record is added, so it is the zero-based index of the
-            ' flange being read, and the first flange is logged as "Flange 0". ToHTML numbers rows
-            ' from 1, so the flange logged as "Flange 2" appears there as id(3).
-            Dim tNum As Integer = Flanges.Count
+            ' This is one-based, matching the flange's id(tNum) in the table.
+            Dim tNum As Integer = Flanges.Count + 1
             Dim tFlange As New sC2Flange
 
             ' Fields are read strictly in file order. Each call reads from tWorkingString and writes what is
@@ -466,7 +464,7 @@ Namespace HeaderBlocks
                 tOutput &= $"<td>{Flanges(i).SY7}</td>"
                 tOutput &= $"<td>{Flanges(i).SY8}</td>"
                 tOutput &= $"<td>{Flanges(i).SY9}</td>"
-                tOutput &= $"<td>{Flanges(i).ClassName}</td>"
+                tOutput &= $"<td>{System.Net.WebUtility.HtmlEncode(Flanges(i).ClassName)}</td>"
                 tOutput &= "</tr>"
             Next
             tOutput &= "</tbody>"

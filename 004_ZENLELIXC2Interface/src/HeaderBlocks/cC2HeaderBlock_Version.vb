@@ -86,7 +86,7 @@ Namespace HeaderBlocks
             ' shown can differ from the one in the file.
             tStringToReturn &= String.Format("<tr><td>Version of .CII file</td><td>{0}</td></tr>", Me.GVersion)
             tStringToReturn &= String.Format("<tr><td>Version of Ceasar To Save the File</td><td>{0}</td></tr>", Me.RVersion)
-            tStringToReturn &= String.Format("<tr><td>ICodePage</td><td>{0}</td></tr>", Me.ICodePage)
+            tStringToReturn &= String.Format("<tr><td>ICodePage</td><td>{0}</td></tr>", System.Net.WebUtility.HtmlEncode(Me.ICodePage))
             tStringToReturn &= "</tbody></table>"
 
             Return tStringToReturn
