@@ -212,7 +212,7 @@ Public Class C2ImportTests
         Dim Text As String = SampleText.Replace("          0.0        500.0", "          abc        500.0")
 
         Assert.False(Import(Text, Model))
-        Assert.Equal({"Element 1 - Unable to read Delta X"}, LoggedErrors())
+        Assert.Equal({"Element 2 - Unable to read Delta X"}, LoggedErrors())
         Assert.Single(Model.HeaderBlock_Elements.Elements)
     End Sub
 

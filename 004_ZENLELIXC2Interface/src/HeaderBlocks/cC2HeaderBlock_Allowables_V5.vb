@@ -83,9 +83,9 @@ Public Class cC2HeaderBlock_Allowables_V5
         ' and is assigned back here. Fields are therefore found only by their order: reordering,
         ' adding or removing a read shifts every later field by 13 characters.
         Dim lcRemainingString As String = inStartingString
-        ' This is the zero-based position the record will take in Allowables. It is used only in
-        ' log messages, so log index 0 matches the row labelled id(1) in ToHTML.
-        Dim lcIndex As Integer = Allowables.Count
+        ' This is one-based and used only in log messages, so log index 1 matches the row
+        ' labelled id(1) in ToHTML.
+        Dim lcIndex As Integer = Allowables.Count + 1
         ' A new entry is built per record so values from a previous record cannot carry over into
         ' fields of this one.
         Dim lcAllowables As New C2Interface.Structures.sC2Allowables
@@ -1280,7 +1280,7 @@ Public Class cC2HeaderBlock_Allowables_V5
             lcRet += "<tr>"
             ' Ids are one-based and prefixed per table, as allowables1_, allowables2_ and
             ' allowables3_, so the same record has a distinct id in each table. Log messages from
-            ' parsing use the zero-based index, so log index 0 is id(1) here.
+            ' parsing use the same one-based index, so log index 1 is id(1) here.
             lcRet += String.Format("<td id=""allowables1_{0}"">id({0})</td>", lcIndex + 1)
             ' String.Format with no provider formats doubles in the current culture. The same file
             ' can therefore show 1.5 on one machine and 1,5 on another.

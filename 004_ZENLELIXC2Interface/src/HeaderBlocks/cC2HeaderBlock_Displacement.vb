@@ -55,9 +55,9 @@ Namespace HeaderBlocks
     Private Function ParseElementContents(ByVal inStartingString As String, ByRef outRemainingString As String, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
       '---Function Variables---
       Dim l_WorkingString As String = inStartingString
-      ' This is the zero-based index of the entry being parsed, because it is read before the
-      ' append. The list is never cleared, so parsing again continues the numbering.
-      Dim l_DisplacmentNum As Integer = Displacements.Count
+      ' This is one-based, matching the entry's id(n) in the table. The list is never cleared,
+      ' so parsing again continues the numbering.
+      Dim l_DisplacmentNum As Integer = Displacements.Count + 1
       Dim l_DofFirstNode As Integer
       Dim l_DofSecondNode As Integer
       '---Get each dof for Node1

@@ -88,7 +88,7 @@ Namespace HeaderBlocks
 
       'Create an element
       Dim myElement As sC2Element
-      Dim myElementNumber As Integer = Elements.Count
+      Dim myElementNumber As Integer = Elements.Count + 1
 
       ' A fresh record per call, so no field carries over from the previous element.
       myElement = New sC2Element

@@ -60,9 +60,8 @@ Namespace HeaderBlocks
 
         Private Function ParseElementContents(ByVal inStartingString As String, ByRef outRemainingString As String, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
             Dim strWorkingText = inStartingString
-            ' This is the count before the add, so log messages number pairs from zero while
-            ' ToHTML numbers them from one.
-            Dim intEquipmentIndex = Me.Equipment.Count
+            ' This is one-based, so log messages number pairs as ToHTML does.
+            Dim intEquipmentIndex = Me.Equipment.Count + 1
             'Local Elements
             Dim localEquipmentElement1 As New sC2Equipment
             Dim localEquipmentElement2 As New sC2Equipment

@@ -50,8 +50,8 @@ Namespace HeaderBlocks
 
         Private Function ParseElementContents(ByVal inStartingString As String, ByRef outRemainingString As String, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
             Dim strWorkingText = inStartingString
-            ' This is the zero-based count before the add; ToHTML numbers the same joint from one.
-            Dim intExpansionJointIndex = Me.ExpansionJoints.Count
+            ' This is one-based, as ToHTML numbers the same joint.
+            Dim intExpansionJointIndex = Me.ExpansionJoints.Count + 1
             'Local Elements
             Dim localExpansionJoints As New sC2ExpansionJoint
 

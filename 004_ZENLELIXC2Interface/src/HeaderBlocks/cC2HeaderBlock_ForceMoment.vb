@@ -73,9 +73,8 @@ Namespace HeaderBlocks
 
       'Setup working strings
       lWorkingString = inStartingString
-      ' This is taken before the entry is added, so log messages number entries from zero. The
-      ' third entry is reported as Force/Moment 2, while ToHTML shows it as id(3).
-      lCurrentIndex = ForceMoments.Count()
+      ' One-based, so the third entry is reported as Force/Moment 3, as ToHTML shows it as id(3).
+      lCurrentIndex = ForceMoments.Count() + 1
       'Determine if we have a Node1 line
       lTempNode1ForceMomentList = New List(Of Structures.sC2ForceMoment)
       For lCurrentLine As Integer = 0 To 8

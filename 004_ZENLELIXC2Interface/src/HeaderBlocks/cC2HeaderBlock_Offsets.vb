@@ -60,9 +60,8 @@ Namespace HeaderBlocks
         Private Function ParseElementContents(inStartingString As String, ByRef outRemainingString As String, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
 
             Dim lStartingString = inStartingString
-            ' Zero-based count taken before the add, so log messages number entries from 0. ToHTML
-            ' numbers from 1, so the third entry logs as "Offset 2" but is shown as id(3).
-            Dim lIndex = Offsets.Count
+            ' One-based, so the third entry logs as "Offset 3", as ToHTML shows it as id(3).
+            Dim lIndex = Offsets.Count + 1
             ' lTemp is added only after all six fields succeed, so a partial entry never reaches
             ' Offsets.
             Dim lTemp As New Structures.sC2Offset
@@ -130,8 +129,7 @@ Namespace HeaderBlocks
             For i = 0 To Offsets.Count - 1
 
                 lHTML &= "<tr>"
-                ' One-based id, matching the column header numbering but not the zero-based log
-                ' index.
+                ' One-based id, matching the column header numbering and the log index.
                 lHTML &= String.Format("<td id=""offset_{0}"">id({0})</td>", i + 1)
                 lHTML &= String.Format("<td>{0}</td>", Offsets(i).From_Offset_X)
                 lHTML &= String.Format("<td>{0}</td>", Offsets(i).From_Offset_Y)

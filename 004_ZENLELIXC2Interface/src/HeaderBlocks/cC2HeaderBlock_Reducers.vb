@@ -57,8 +57,8 @@ Namespace HeaderBlocks
         Private Function ParseElementContents(inStartingString As String, ByRef outRemainingString As String, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
 
             Dim lStartingString = inStartingString
-            ' Zero-based index for log messages; ToHTML shows the same entry as index + 1.
-            Dim lIndex = Reducers.Count
+            ' One-based index for log messages, as ToHTML shows the same entry.
+            Dim lIndex = Reducers.Count + 1
             ' Added only after all five fields succeed, so Reducers never holds a partial entry.
             Dim lTemp As New Structures.sC2Reducer
 

@@ -62,9 +62,9 @@ Public Class cC2HeaderBlock_Restraint_V5
     Private Function ParseElementContents_FixedWidth(inStartingString As String, ByRef outRemainingString As String, Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
 
         Dim lRemainingString As String = inStartingString
-        ' Restraints.Count counts groups, so this index in the log messages is a group count
-        ' rather than a running restraint number.
-        Dim lRestraintIndex As Integer = Restraints.Count
+        ' Restraints.Count counts groups, so this one-based index in the log messages is the
+        ' group's id(n) in the table rather than a running restraint number.
+        Dim lRestraintIndex As Integer = Restraints.Count + 1
 
         Dim lRestraint As New sC2Restraint
 
@@ -184,7 +184,7 @@ Public Class cC2HeaderBlock_Restraint_V5
         For lLineIndex As Integer = 0 To CInt(lNumRestraintLines / 4) - 1
             Dim lStartLine As Integer = lLineIndex * 4
             If Not ParseElementContents_WhiteSpaceSeparators(lStartLine, m_HeaderContentsLines, inGraphicalLoggingEnabled, inMessageFormat) Then
-                ' This message numbers restraints from 1, unlike the per-field messages.
+                ' This message numbers restraints from 1, as the per-field messages do.
                 If inGraphicalLoggingEnabled Then cLogManager.LogManager.AddMessage(String.Format("Unable to parse restraint data for restraint {0}.", lLineIndex + 1), eMessageLevel.Severe, inMessageFormat)
                 Return False
             End If
@@ -195,7 +195,7 @@ Public Class cC2HeaderBlock_Restraint_V5
 
     Private Function ParseElementContents_WhiteSpaceSeparators(ByRef inStartLine As Integer, ByRef inLines As List(Of String), Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
 
-        Dim lRestraintIndex As Integer = Restraints.Count
+        Dim lRestraintIndex As Integer = Restraints.Count + 1
 
         Dim lRestraint As New sC2Restraint
 

@@ -61,10 +61,8 @@ Namespace HeaderBlocks
         ''' </summary>
         Private Function ParseElementContents(ByVal inStartingString As String, ByRef outRemainingString As String, Optional ByVal inGraphicalLoggingEnabled As Boolean = True, Optional ByVal inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
             Dim RemainingString As String = inStartingString
-            ' This is the zero-based position the record will take in SIFTees. The HTML table
-            ' numbers the same record one higher, so a log message about SIF Tee 0 refers to row
-            ' id(1).
-            Dim CurrentID As Integer = SIFTees.Count
+            ' This is one-based, matching the record's id(CurrentID) in the table.
+            Dim CurrentID As Integer = SIFTees.Count + 1
             Dim TempTee As New sC2SIFTees
 
             ' Node and Type are the only integer fields. The two notes are strings and every other

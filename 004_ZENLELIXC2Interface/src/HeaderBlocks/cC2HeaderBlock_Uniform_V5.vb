@@ -53,8 +53,8 @@ Namespace HeaderBlocks
 
         Private Function ParseElementContents(ByVal inStartingString As String, ByRef outRemainingString As String, Optional ByVal inGraphicalLoggingEnabled As Boolean = True, Optional ByVal inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
             Dim RemainingString As String = inStartingString
-            ' This is zero-based; the table shows the record as id(CurrentID + 1).
-            Dim CurrentID As Integer = Me.UniformLoads.Count
+            ' This is one-based, matching the record's id(CurrentID) in the table.
+            Dim CurrentID As Integer = Me.UniformLoads.Count + 1
 
             Dim TempLoadVectors As New List(Of sC2Uniform)
 

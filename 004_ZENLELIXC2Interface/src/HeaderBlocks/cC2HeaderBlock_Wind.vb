@@ -80,9 +80,9 @@ Namespace HeaderBlocks
             ' Setup
             Dim tWorkingString As String = inStartingString
 
-            ' Zero-based index of the entry being parsed, used only in log messages. The first
-            ' entry is reported as Wind 0.
-            Dim tWindIndex As Integer = Me.WindLoads.Count
+            ' One-based index of the entry being parsed, used only in log messages, matching the
+            ' entry's id(n) in the table.
+            Dim tWindIndex As Integer = Me.WindLoads.Count + 1
             ' The entry is added only after all six fields are read, so a partly read entry never
             ' reaches WindLoads.
             Dim tNewLoad As New sC2Wind
@@ -136,7 +136,7 @@ Namespace HeaderBlocks
 
         ''' <summary>
         ''' Produces one table row per entry, in parse order. Row ids are one-based, so the entry
-        ''' logged as Wind 0 gets id wind_1. Cross-page links must use this numbering.
+        ''' logged as Wind 1 gets id wind_1. Cross-page links must use this numbering.
         ''' </summary>
         Public Overrides Function ToHTML() As String
 
