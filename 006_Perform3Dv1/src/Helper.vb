@@ -167,10 +167,10 @@ Public Class Helper
 
         'Create the event handler
         ' The backendGUID value gets handed to the backend ... the back end will signal this event when it is ready; it starts as automatic reset, in the state of not signaled
-        Dim waiter_Frontend As New System.Threading.EventWaitHandle(False, Threading.EventResetMode.AutoReset, backendGUID) 'frontend called to be signaled by backend
+        Using waiter_Frontend As New System.Threading.EventWaitHandle(False, Threading.EventResetMode.AutoReset, backendGUID) 'frontend called to be signaled by backend
 
         'Start the other process
-        Dim p As New System.Diagnostics.Process
+        Using p As New System.Diagnostics.Process
         Dim clientName As String = System.Reflection.Assembly.GetExecutingAssembly.GetName().Name
         ' This can be "-1" when the version could not be read. Double.ToString uses the current
         ' culture, so the decimal separator may vary.
@@ -189,12 +189,26 @@ Public Class Helper
         End With
 
         p.Start()
-        ' WaitOne has no timeout, so this returns only after the backend sets the named event.
-        waiter_Frontend.WaitOne() 'hold up here waiting for the event to be set by the backend which indicates that it is ready to use
+        Dim processID As Integer = p.Id
+        ' This returns after the backend sets the named event, or when the backend process exits
+        ' without setting it.
+        Using procExit As New ProcessWaitHandle(p.Handle)
+            System.Threading.WaitHandle.WaitAny(New System.Threading.WaitHandle() {waiter_Frontend, procExit}) 'hold up here waiting for the event to be set by the backend which indicates that it is ready to use
+        End Using
 
         ' The process ID becomes part of the running-object-table name used in GetObjectProcess.
-        Return p.Id
+        Return processID
+        End Using
+        End Using
     End Function
+
+    Private NotInheritable Class ProcessWaitHandle
+        Inherits System.Threading.WaitHandle
+
+        Public Sub New(handle As IntPtr)
+            SafeWaitHandle = New Microsoft.Win32.SafeHandles.SafeWaitHandle(handle, False)
+        End Sub
+    End Class
 
 
     Private Function StartAPIWrapper(fullPath As String) As cOAPI

@@ -53,6 +53,16 @@ Public Class Perform3Dv1Tests
     End Sub
 
     <Fact>
+    Public Sub ProgramThatExitsBeforeItIsReadyGivesNothing()
+        ' Under Mono a named event is not shared between processes, so the program the helper
+        ' starts fails to open the ready event and exits without setting it.
+        Dim program = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Perform3D.exe")
+        Dim launch = Task.Run(Function() m_Helper.CreateObject(program))
+        Assert.True(launch.Wait(30000), "the helper still waits for a program that has exited")
+        Assert.Null(launch.Result)
+    End Sub
+
+    <Fact>
     Public Sub VersionNumbers()
         Dim file = FileVersionInfo.GetVersionInfo(GetType(Helper).Assembly.Location)
         Assert.Equal(file.FileMajorPart + file.FileMinorPart / 1000, m_Helper.GetOAPIVersionNumber())
