@@ -15,7 +15,7 @@ Public Interface cGroups
     ''' <param name="GroupNames">An array of returned names</param>
     ''' <param name="NumberGroupNodes">If requested, the array of the number of nodes in each requested group</param>
     ''' <returns>Integer Returned error code, 0 implies no error</returns>
-    Function GetSystemGroups(ByRef NumberItems As Integer, ByRef GroupNames() As String, Optional NumberGroupNodes() As Integer = Nothing) As Integer
+    Function GetSystemGroups(ByRef NumberItems As Integer, ByRef GroupNames() As String, Optional ByRef NumberGroupNodes() As Integer = Nothing) As Integer
 
     ''' <summary> This function returns the group name, group category, and number of nodes and elements within all current groups. This does not create a new group </summary>
     ''' <param name="NumberItems">The length of the returned arrays</param>
@@ -25,8 +25,8 @@ Public Interface cGroups
     ''' <param name="NumberGroupNodes">If requested, the array of the number of nodes in each requested group</param>
     ''' <param name="NumberGroupElements">If requested, the array of the number of elements in each requested group</param>
     ''' <returns>Integer Returned error code, 0 implies no error</returns>
-    Function GetGroupInfo(ByRef NumberItems As Integer, ByRef GroupNames() As String, ByRef NodeGroupCategory() As eGroupCategory, ByRef SubGroupCategories() As String, Optional NumberGroupNodes() As Integer = Nothing,
-                          Optional NumberGroupElements() As Integer = Nothing) As Integer
+    Function GetGroupInfo(ByRef NumberItems As Integer, ByRef GroupNames() As String, ByRef NodeGroupCategory() As eGroupCategory, ByRef SubGroupCategories() As String, Optional ByRef NumberGroupNodes() As Integer = Nothing,
+                          Optional ByRef NumberGroupElements() As Integer = Nothing) As Integer
 
 
     ''' <summary>This function returns the nodes in any group.  If the concept of "ALL" is mathematically true, no array is returned.   If a string name is specified through the variable GroupName, the program will try to locate a user-supplied group node list whose NodeListName 
