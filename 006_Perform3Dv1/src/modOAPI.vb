@@ -17,8 +17,8 @@ Module modOAPI
         Dim thisAssembly As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
         ' Only simple names, the text before the first comma, are compared. Any version or culture
         ' requested under this assembly's name is therefore answered with this file. args.Name
-        ' needs a comma, otherwise IndexOf returns -1 and Substring throws.
-        If thisAssembly.FullName.Substring(0, thisAssembly.FullName.IndexOf(",")) = args.Name.Substring(0, args.Name.IndexOf(",")) Then
+        ' may also be a simple name with no comma, in which case the whole name is compared.
+        If thisAssembly.FullName.Substring(0, thisAssembly.FullName.IndexOf(",")) = args.Name.Split(","c)(0) Then
             result = System.Reflection.Assembly.LoadFrom(thisAssembly.Location)
         End If
         ' Returning Nothing leaves the request to other handlers or lets the load fail as usual.
