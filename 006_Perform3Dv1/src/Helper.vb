@@ -169,36 +169,35 @@ Public Class Helper
         ' The backendGUID value gets handed to the backend ... the back end will signal this event when it is ready; it starts as automatic reset, in the state of not signaled
         Using waiter_Frontend As New System.Threading.EventWaitHandle(False, Threading.EventResetMode.AutoReset, backendGUID) 'frontend called to be signaled by backend
 
-        'Start the other process
-        Using p As New System.Diagnostics.Process
-        Dim clientName As String = System.Reflection.Assembly.GetExecutingAssembly.GetName().Name
-        ' This can be "-1" when the version could not be read. Double.ToString uses the current
-        ' culture, so the decimal separator may vary.
-        Dim minOAPIVersionNumber As String = GetOAPIVersionNumber().ToString()
-        With p.StartInfo
-            .FileName = GetCaseSensitivePath(fullPath)
-            .UseShellExecute = False
-            ' The arguments are positional: main name, event name, client name, minimum version,
-            ' then /A, each quoted. The receiver depends on this order.
-            .Arguments = """" & mainGUID & """" &
-                         " """ & backendGUID & """" &
-                         " """ & clientName & """" &
-                         " """ & minOAPIVersionNumber & """" &
-                         " /A"
-            .WorkingDirectory = System.IO.Path.GetDirectoryName(fullPath) 'same as for a normal user double-clicking the exe from explorer
-        End With
+            'Start the other process
+            Using p As New System.Diagnostics.Process
+                Dim clientName As String = System.Reflection.Assembly.GetExecutingAssembly.GetName().Name
+                ' This can be "-1" when the version could not be read. Double.ToString uses the current
+                ' culture, so the decimal separator may vary.
+                Dim minOAPIVersionNumber As String = GetOAPIVersionNumber().ToString()
+                With p.StartInfo
+                    .FileName = GetCaseSensitivePath(fullPath)
+                    .UseShellExecute = False
+                    ' The arguments are positional: main name, event name, client name, minimum version,
+                    ' then /A, each quoted. The receiver depends on this order.
+                    .Arguments = """" & mainGUID & """" &
+                                 " """ & backendGUID & """" &
+                                 " """ & clientName & """" &
+                                 " """ & minOAPIVersionNumber & """" &
+                                 " /A"
+                    .WorkingDirectory = System.IO.Path.GetDirectoryName(fullPath) 'same as for a normal user double-clicking the exe from explorer
+                End With
 
-        p.Start()
-        Dim processID As Integer = p.Id
-        ' This returns after the backend sets the named event, or when the backend process exits
-        ' without setting it.
-        Using procExit As New ProcessWaitHandle(p.Handle)
-            System.Threading.WaitHandle.WaitAny(New System.Threading.WaitHandle() {waiter_Frontend, procExit}) 'hold up here waiting for the event to be set by the backend which indicates that it is ready to use
-        End Using
+                p.Start()
+                ' This returns after the backend sets the named event, or when the backend process exits
+                ' without setting it.
+                Using procExit As New ProcessWaitHandle(p.Handle)
+                    System.Threading.WaitHandle.WaitAny(New System.Threading.WaitHandle() {waiter_Frontend, procExit}) 'hold up here waiting for the event to be set by the backend which indicates that it is ready to use
+                End Using
 
-        ' The process ID becomes part of the running-object-table name used in GetObjectProcess.
-        Return processID
-        End Using
+                ' The process ID becomes part of the running-object-table name used in GetObjectProcess.
+                Return p.Id
+            End Using
         End Using
     End Function
 
