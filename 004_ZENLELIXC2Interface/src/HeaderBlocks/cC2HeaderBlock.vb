@@ -85,7 +85,8 @@ Namespace HeaderBlocks
         Private Function ParseElementContents(inStartingString As String, ByRef outRemainingString As String,
                                               Optional inGraphicalLoggingEnabled As Boolean = True, Optional inMessageFormat As cLogManager.eStoredFonts = cLogManager.eStoredFonts.using_log_settings) As Boolean
             Dim temporaryString As String = inStartingString
-            Dim numBendsCurrently As Integer = Me.Bends.Count
+            ' This is one-based, matching the bend's id(bendNumber) in the table.
+            Dim bendNumber As Integer = Me.Bends.Count + 1
 
             Dim bend As New sC2Bend
 
@@ -93,7 +94,7 @@ Namespace HeaderBlocks
             ' every file is interpreted. A failure at any field abandons the partly filled bend.
             If Not Me.ReadDouble(temporaryString, 13, bend.BendRadius, temporaryString) Then
                 If inGraphicalLoggingEnabled Then
-                    cLogManager.LogManager.AddMessage($"Bend {numBendsCurrently + 1} - Unable to read Bend Radius",
+                    cLogManager.LogManager.AddMessage($"Bend {bendNumber} - Unable to read Bend Radius",
                                                       eMessageLevel.Error, inMessageFormat)
                 End If
                 Return False
@@ -101,7 +102,7 @@ Namespace HeaderBlocks
 
             If Not Me.ReadInteger(temporaryString, 13, bend.BendType, temporaryString) Then
                 If inGraphicalLoggingEnabled Then
-                    cLogManager.LogManager.AddMessage($"Bend {numBendsCurrently + 1} - Unable to read Bend Type",
+                    cLogManager.LogManager.AddMessage($"Bend {bendNumber} - Unable to read Bend Type",
                                                       eMessageLevel.Error, inMessageFormat)
                 End If
                 Return False
@@ -109,7 +110,7 @@ Namespace HeaderBlocks
 
             If Not Me.ReadDouble(temporaryString, 13, bend.BendAngleToNode1, temporaryString) Then
                 If inGraphicalLoggingEnabled Then
-                    cLogManager.LogManager.AddMessage($"Bend {numBendsCurrently + 1} - Unable to read Bend Angle to Node 1",
+                    cLogManager.LogManager.AddMessage($"Bend {bendNumber} - Unable to read Bend Angle to Node 1",
                                                       eMessageLevel.Error, inMessageFormat)
                 End If
                 Return False
@@ -117,7 +118,7 @@ Namespace HeaderBlocks
 
             If Not Me.ReadInteger(temporaryString, 13, bend.Node1, temporaryString) Then
                 If inGraphicalLoggingEnabled Then
-                    cLogManager.LogManager.AddMessage($"Bend {numBendsCurrently + 1} - Unable to read Node 1",
+                    cLogManager.LogManager.AddMessage($"Bend {bendNumber} - Unable to read Node 1",
                                                       eMessageLevel.Error, inMessageFormat)
                 End If
                 Return False
@@ -125,7 +126,7 @@ Namespace HeaderBlocks
 
             If Not Me.ReadDouble(temporaryString, 13, bend.BendAngleToNode2, temporaryString) Then
                 If inGraphicalLoggingEnabled Then
-                    cLogManager.LogManager.AddMessage($"Bend {numBendsCurrently + 1} - Unable to read Bend Angle to Node 2",
+                    cLogManager.LogManager.AddMessage($"Bend {bendNumber} - Unable to read Bend Angle to Node 2",
                                                       eMessageLevel.Error, inMessageFormat)
                 End If
                 Return False
@@ -133,7 +134,7 @@ Namespace HeaderBlocks
 
             If Not Me.ReadInteger(temporaryString, 13, bend.Node2, temporaryString) Then
                 If inGraphicalLoggingEnabled Then
-                    cLogManager.LogManager.AddMessage($"Bend {numBendsCurrently + 1} - Unable to read Node 2",
+                    cLogManager.LogManager.AddMessage($"Bend {bendNumber} - Unable to read Node 2",
                                                       eMessageLevel.Error, inMessageFormat)
                 End If
                 Return False
@@ -141,7 +142,7 @@ Namespace HeaderBlocks
 
             If Not Me.ReadDouble(temporaryString, 13, bend.BendAngleToNode3, temporaryString) Then
                 If inGraphicalLoggingEnabled Then
-                    cLogManager.LogManager.AddMessage($"Bend {numBendsCurrently + 1} - Unable to read Bend Angle to Node 3",
+                    cLogManager.LogManager.AddMessage($"Bend {bendNumber} - Unable to read Bend Angle to Node 3",
                                                       eMessageLevel.Error, inMessageFormat)
                 End If
                 Return False
@@ -149,7 +150,7 @@ Namespace HeaderBlocks
 
             If Not Me.ReadInteger(temporaryString, 13, bend.Node3, temporaryString) Then
                 If inGraphicalLoggingEnabled Then
-                    cLogManager.LogManager.AddMessage($"Bend {numBendsCurrently + 1} - Unable to read Node 3",
+                    cLogManager.LogManager.AddMessage($"Bend {bendNumber} - Unable to read Node 3",
                                                       eMessageLevel.Error, inMessageFormat)
                 End If
                 Return False
@@ -157,7 +158,7 @@ Namespace HeaderBlocks
 
             If Not Me.ReadInteger(temporaryString, 13, bend.NumMiterCuts, temporaryString) Then
                 If inGraphicalLoggingEnabled Then
-                    cLogManager.LogManager.AddMessage($"Bend {numBendsCurrently + 1} - Unable to read Number of Miter Cuts",
+                    cLogManager.LogManager.AddMessage($"Bend {bendNumber} - Unable to read Number of Miter Cuts",
                                                       eMessageLevel.Error, inMessageFormat)
                 End If
                 Return False
@@ -165,7 +166,7 @@ Namespace HeaderBlocks
 
             If Not Me.ReadDouble(temporaryString, 13, bend.FittingThicknessOfBend, temporaryString) Then
                 If inGraphicalLoggingEnabled Then
-                    cLogManager.LogManager.AddMessage($"Bend {numBendsCurrently + 1} - Unable to read Fitting Thickness of Bend",
+                    cLogManager.LogManager.AddMessage($"Bend {bendNumber} - Unable to read Fitting Thickness of Bend",
                                                       eMessageLevel.Error, inMessageFormat)
                 End If
                 Return False
@@ -173,7 +174,7 @@ Namespace HeaderBlocks
 
             If Not Me.ReadInteger(temporaryString, 13, bend.SeamWeld, temporaryString) Then
                 If inGraphicalLoggingEnabled Then
-                    cLogManager.LogManager.AddMessage($"Bend {numBendsCurrently + 1} - Unable to read Seam Weld",
+                    cLogManager.LogManager.AddMessage($"Bend {bendNumber} - Unable to read Seam Weld",
                                                       eMessageLevel.Error, inMessageFormat)
                 End If
                 Return False
@@ -181,7 +182,7 @@ Namespace HeaderBlocks
 
             If Not Me.ReadDouble(temporaryString, 13, bend.BendFlexFactor, temporaryString) Then
                 If inGraphicalLoggingEnabled Then
-                    cLogManager.LogManager.AddMessage($"Bend {numBendsCurrently + 1} - Unable to read Bend Flex Factor",
+                    cLogManager.LogManager.AddMessage($"Bend {bendNumber} - Unable to read Bend Flex Factor",
                                                       eMessageLevel.Error, inMessageFormat)
                 End If
                 Return False
@@ -189,7 +190,7 @@ Namespace HeaderBlocks
 
             If Not Me.ReadDouble(temporaryString, 13, bend.BendWeldStrengthReductionFactor, temporaryString) Then
                 If inGraphicalLoggingEnabled Then
-                    cLogManager.LogManager.AddMessage($"Bend {numBendsCurrently + 1} - Unable to read Bend Weld Strength Reduction Factor",
+                    cLogManager.LogManager.AddMessage($"Bend {bendNumber} - Unable to read Bend Weld Strength Reduction Factor",
                                                       eMessageLevel.Error, inMessageFormat)
                 End If
                 Return False
@@ -201,7 +202,7 @@ Namespace HeaderBlocks
             If m_VersionMinor >= cC2ModelFactory.eC2FileVersionMinor.V11 Then
                 If Not Me.ReadDouble(temporaryString, 13, bend.OverlayThickness, temporaryString) Then
                     If inGraphicalLoggingEnabled Then
-                        cLogManager.LogManager.AddMessage($"Bend {numBendsCurrently + 1} - Unable to read Bend Overlay Thickness",
+                        cLogManager.LogManager.AddMessage($"Bend {bendNumber} - Unable to read Bend Overlay Thickness",
                                                           eMessageLevel.Error, inMessageFormat)
                     End If
                     Return False
