@@ -171,9 +171,9 @@ Public Class cC2Model
 			Dim RefY As Double = 0.0F
 			Dim RefZ As Double = 0.0F
 
-			' With the flag set, every group starts at the origin from its first node.
-			' ReferenceCoordinateProvided does not look at this flag, so a group with coordinate
-			' entries keeps this origin-based placement and is not moved in step 2.
+			' With the flag set, the group starts at the origin from its first node. Populate then
+			' hands the groups no coordinate block, so every group but the first has no reference
+			' and is placed from a linked group in step 2.
 			If inIgnoreCoordBlockData = False Then
 				For i As Integer = 0 To Nodes.Count - 1
 
@@ -412,7 +412,7 @@ Public Class cC2Model
 			' NodeGroupCounter is the index of the last group, not the count, so the loop is
 			' inclusive.
 			For i As Integer = 0 To NodeGroupCounter
-				Dim NewNodeGroup As New cNodeGroup(inHeaderBlock_CoordinateData)
+				Dim NewNodeGroup As New cNodeGroup(If(inIgnoreCoordBlockData, Nothing, inHeaderBlock_CoordinateData))
 
 
 				' Nodes of one group are contiguous in ListOfNodes because the group counter never

@@ -225,7 +225,10 @@ Public Class C2ImportTests
         AssertNode(Model.FinalCIIJointLocations, 10, 0, 0, 0)
         AssertNode(Model.FinalCIIJointLocations, 60, 800, 500, 400)
 
-        Assert.True(Import(SampleText, Model, inIgnoreCoordinates:=True))
+        ' Ignored entries in both chains: the second chain is still placed from the first.
+        Dim Coords As String = "  " & Field("2") & vbCrLf & "  " & Field("10") & Field("100.0") & Field("200.0") & Field("300.0") & vbCrLf &
+            "  " & Field("50") & Field("0.0") & Field("0.0") & Field("0.0") & vbCrLf
+        Assert.True(Import(SampleText.Substring(0, SampleText.IndexOf("#$ COORDS")) & "#$ COORDS" & vbCrLf & Coords, Model, inIgnoreCoordinates:=True))
         AssertNode(Model.FinalCIIJointLocations, 10, 0, 0, 0)
         AssertNode(Model.FinalCIIJointLocations, 40, 1000, 500, -300)
         AssertNode(Model.FinalCIIJointLocations, 60, 800, 500, 400)
