@@ -232,14 +232,15 @@ public partial class Graphics : ICloneable, IDisposable
                 TransformScreenToReal(x1, y1, z1, ref x1p, ref y1p, ref z1p);
                 TransformScreenToReal(x2, y2, z2, ref x2p, ref y2p, ref z2p);
                 TransformScreenToReal(x3, y3, z3, ref x3p, ref y3p, ref z3p);
-                // Only the first two vertices are pulled back from the camera here. The third
-                // keeps its transformed z.
+                // Each vertex is pulled back from the camera, as in DXAddOneTempLine.
                 if (DXSystem.OrthoView == 4 | DXSystem.OrthoView == 3)
                 {
                     if (z1p > this.Camera.GetPosition().Z - 10.0f * DXSystem.Configuration.ScreenNear)
                         z1p = this.Camera.GetPosition().Z - 10.0f * DXSystem.Configuration.ScreenNear;
                     if (z2p > this.Camera.GetPosition().Z - 10.0f * DXSystem.Configuration.ScreenNear)
                         z2p = this.Camera.GetPosition().Z - 10.0f * DXSystem.Configuration.ScreenNear;
+                    if (z3p > this.Camera.GetPosition().Z - 10.0f * DXSystem.Configuration.ScreenNear)
+                        z3p = this.Camera.GetPosition().Z - 10.0f * DXSystem.Configuration.ScreenNear;
                 }
             }
             else
@@ -297,6 +298,8 @@ public partial class Graphics : ICloneable, IDisposable
                         z1p = this.Camera.GetPosition().Z - 10.0f * DXSystem.Configuration.ScreenNear;
                     if (z2p > this.Camera.GetPosition().Z - 10.0f * DXSystem.Configuration.ScreenNear)
                         z2p = this.Camera.GetPosition().Z - 10.0f * DXSystem.Configuration.ScreenNear;
+                    if (z3p > this.Camera.GetPosition().Z - 10.0f * DXSystem.Configuration.ScreenNear)
+                        z3p = this.Camera.GetPosition().Z - 10.0f * DXSystem.Configuration.ScreenNear;
                 }
             }
             else

@@ -64,6 +64,9 @@ public class GraphicsTests
         Assert.Equal(5, area[2].y, 3);
         Assert.Equal(new Color4(0, 1, 0, 1), area[1].clr);
         Assert.Equal(2, view.DXTempPatternLines[1].Pattern);
+        // A vertex at the near plane is pulled back in front of the camera (z 50), the third too.
+        view.DXAddOneTempUnShaddedArea(200, 150, 0, 300, 150, 0, 200, 50, 0, 0xFF, true);
+        Assert.All(view.m_UnShaddedAreas.Last().ModelObject, p => Assert.Equal(49, p.z, 3));
     }
 
     [Fact] // Outside ZenleLixPlant the low byte is red; TFactor sets or keeps alpha.
