@@ -872,9 +872,16 @@ Public MustInherit Class cTableBase
 
             Case exportExcel_DB
                 If usingInputArray Then
-                    For k = 1 To NumExcelCols
+                    ' The text array is indexed by field number. Each field set takes the column
+                    ' that carries its name, as in DBInSet, unless DBInSet has already stored its
+                    ' value there.
+                    For k = 1 To m_Fields.Count
                         If StrCompX(usingArray(1, k), "Yes", CompareMethod.Text) = 0 Then
-                            DBExcelArray(k, ExcelRow) = usingArray(2, k)
+                            For XX = 1 To DBnfield
+                                If StrCompX(m_Fields(k - 1).Name, DBExcelFieldName(XX)) AndAlso DBExcelArray(XX, ExcelRow) Is Nothing Then
+                                    DBExcelArray(XX, ExcelRow) = usingArray(2, k)
+                                End If
+                            Next XX
                         End If
                     Next k
                 End If

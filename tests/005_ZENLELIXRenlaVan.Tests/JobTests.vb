@@ -63,6 +63,18 @@ Public Class JobTests
                         String.Join(",", r.Descendants(ss + "Data").Select(Function(d) d.Attribute(ss + "Type").Value & "=" & d.Value)))
         Assert.Equal({"1:String=TABLE:  Beam Properties", "2:String=Beam,String=Span Length,String=Point Load", "3:String=inch,String=kip",
                       "4:String=B1,Number=240,Number=12.5", "5:String=B2,Number=180,Number=8", "6:String=B3,Number=300.25,Number=20"}, rows)
+
+        ' A record in the caller's text array, with the sheet's columns in another order: each
+        ' value stays in its own column, a number as a number.
+        Dim textData(0, 0) As String
+        Table.DBExcelFieldName = {"", "Point Load", "Beam", "Span Length"}
+        Table.ExcelRow = 0
+        Table.StartOfRecord(exportExcel_DB, textData)
+        Table.DBInSet(exportExcel_DB, "Beam", "B4", textData)
+        Table.DBInSet(exportExcel_DB, "Span", 120.0, textData)
+        Table.DBInSet(exportExcel_DB, "Load", 4.5, textData)
+        Table.EndOfRecord(exportExcel_DB, Table.TableName, textData)
+        Assert.Equal({4.5, "B4", 120.0}, {Table.DBExcelArray(1, 1), Table.DBExcelArray(2, 1), Table.DBExcelArray(3, 1)})
     End Sub
 
     <Fact>
